@@ -1,0 +1,6 @@
+''' <summary>
+''' Declares no members here; other files import it by name.
+''' </summary>
+Public Class Maths
+
+End Class

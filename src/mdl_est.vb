@@ -1,0 +1,3 @@
+Partial Module mdl_est
+
+End Module
