@@ -46,6 +46,10 @@ Partial Public Class DuToanFrm
         lbTongCPK.Text = DinhMuc.GTLNVAT.Sum(Function(x) x.ThanhTien).ToString("#,000")
     End Sub
 
+    Private Sub cp_TextChanged(sender As Object, e As EventArgs) Handles cpGT.TextChanged, cpLN.TextChanged, cpVAT.TextChanged
+        TinhDonGia()
+    End Sub
+
     Private Sub bExportSheet_Click(sender As Object, e As EventArgs) Handles bExportSheet.Click
         If Estimate.frm_Ban_Quyen.Kiem_Tra_Ban_Quyen99 = False Then
             Estimate.Dang_ky_online.Show()
@@ -142,7 +146,7 @@ Partial Public Class DuToanFrm
         Call ResetData(Nothing)
     End Sub
 
-    Private Sub bAddDM_Click(sender As Object, e As EventArgs)
+    Private Sub bAddDM_Click(sender As Object, e As EventArgs) Handles bAddDM.Click
         Dim D = If(dgvDMS.CurrentRow Is Nothing, DMS.LastOrDefault, TryCast(dgvDMS.CurrentRow.DataBoundItem, DinhMuc))
         If D Is Nothing Then Exit Sub
 
@@ -160,7 +164,7 @@ Partial Public Class DuToanFrm
         dgvDMS.CurrentCell = dgvDMS.Rows(DMS.IndexOf(NewDinhMuc) + 1).Cells(0)
     End Sub
 
-    Private Sub bRemoveDM_Click(sender As Object, e As EventArgs)
+    Private Sub bRemoveDM_Click(sender As Object, e As EventArgs) Handles bRemoveDM.Click
         If dgvDMS.CurrentRow Is Nothing Then Exit Sub
         Dim D = TryCast(dgvDMS.CurrentRow.DataBoundItem, DinhMuc)
         If D Is Nothing Then Exit Sub

@@ -58,9 +58,9 @@ Public Class Export_Khac
                 MessageBox.Show("Không thể đọc dữ liệu " & ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Finally
                 ' This runs on both paths, so COM references are released even after a read error.
-                If ws IsNot Nothing Then Marshal.ReleaseComObject(ws)
-                If wb IsNot Nothing Then Marshal.ReleaseComObject(wb)
-                If app IsNot Nothing Then Marshal.ReleaseComObject(app)
+                If ws IsNot Nothing Then ReleaseObject(ws)
+                If wb IsNot Nothing Then ReleaseObject(wb)
+                If app IsNot Nothing Then ReleaseObject(app)
             End Try
         End If
     End Sub

@@ -69,9 +69,9 @@ Public Class Export_M
             MessageBox.Show("Không thể đọc dữ liệu " + ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
         Finally
             ' Release COM objects to avoid memory leaks
-            If xlWorkSheet IsNot Nothing Then System.Runtime.InteropServices.Marshal.ReleaseComObject(xlWorkSheet)
-            If xlWorkBook IsNot Nothing Then System.Runtime.InteropServices.Marshal.ReleaseComObject(xlWorkBook)
-            If xlApp IsNot Nothing Then System.Runtime.InteropServices.Marshal.ReleaseComObject(xlApp)
+            If xlWorkSheet IsNot Nothing Then ReleaseObject(xlWorkSheet)
+            If xlWorkBook IsNot Nothing Then ReleaseObject(xlWorkBook)
+            If xlApp IsNot Nothing Then ReleaseObject(xlApp)
         End Try
 
     End Sub

@@ -71,9 +71,9 @@ Public Class Export_NC
         Finally
             ' Released in reverse order of acquisition, each only if set, so a failure in Open or
             ' Sheets still frees what was created.
-            If excelWorksheet IsNot Nothing Then Marshal.ReleaseComObject(excelWorksheet)
-            If excelWorkbook IsNot Nothing Then Marshal.ReleaseComObject(excelWorkbook)
-            If excelApp IsNot Nothing Then Marshal.ReleaseComObject(excelApp)
+            If excelWorksheet IsNot Nothing Then ReleaseObject(excelWorksheet)
+            If excelWorkbook IsNot Nothing Then ReleaseObject(excelWorkbook)
+            If excelApp IsNot Nothing Then ReleaseObject(excelApp)
         End Try
     End Sub
     Private Sub EX_DataVL_RowPrePaint(sender As Object, e As DataGridViewRowPrePaintEventArgs) Handles EX_DataVL.RowPrePaint

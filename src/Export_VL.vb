@@ -58,9 +58,9 @@ Public Class Export_VL
             MessageBox.Show("Không thể đọc dữ liệu " & ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
         Finally
             ' Release COM objects
-            If xlWorkSheet IsNot Nothing Then Marshal.ReleaseComObject(xlWorkSheet)
-            If xlWorkBook IsNot Nothing Then Marshal.ReleaseComObject(xlWorkBook)
-            If excelApp IsNot Nothing Then Marshal.ReleaseComObject(excelApp)
+            If xlWorkSheet IsNot Nothing Then ReleaseObject(xlWorkSheet)
+            If xlWorkBook IsNot Nothing Then ReleaseObject(xlWorkBook)
+            If excelApp IsNot Nothing Then ReleaseObject(excelApp)
         End Try
     End Sub
     Private Sub EX_DataVL_RowPrePaint(sender As Object, e As DataGridViewRowPrePaintEventArgs) Handles EX_DataVL.RowPrePaint

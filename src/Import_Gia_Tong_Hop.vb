@@ -57,9 +57,9 @@ Public Class Import_Gia_Tong_Hop
         Catch ex As Exception
             MessageBox.Show("Không thể đọc dữ liệu " + ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
         Finally
-            If worksheet IsNot Nothing Then Marshal.ReleaseComObject(worksheet)
-            If workbook IsNot Nothing Then Marshal.ReleaseComObject(workbook)
-            If excelApp IsNot Nothing Then Marshal.ReleaseComObject(excelApp)
+            If worksheet IsNot Nothing Then ReleaseObject(worksheet)
+            If workbook IsNot Nothing Then ReleaseObject(workbook)
+            If excelApp IsNot Nothing Then ReleaseObject(excelApp)
         End Try
     End Sub
     Private Sub SaveDataToExcel()
@@ -82,9 +82,9 @@ Public Class Import_Gia_Tong_Hop
         Finally
             workbook.Close()
             excelApp.Quit()
-            Marshal.ReleaseComObject(worksheet)
-            Marshal.ReleaseComObject(workbook)
-            Marshal.ReleaseComObject(excelApp)
+            ReleaseObject(worksheet)
+            ReleaseObject(workbook)
+            ReleaseObject(excelApp)
         End Try
     End Sub
     Private Sub DataTONG_HOP_RowPrePaint(sender As Object, e As DataGridViewRowPrePaintEventArgs) Handles DataTONG_HOP.RowPrePaint

@@ -83,9 +83,9 @@ Public Class Import_VL_NC_VAT
             MessageBox.Show("Không thể đọc dữ liệu " & ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
         Finally
             ' Release COM objects
-            System.Runtime.InteropServices.Marshal.ReleaseComObject(worksheet)
-            System.Runtime.InteropServices.Marshal.ReleaseComObject(workbook)
-            System.Runtime.InteropServices.Marshal.ReleaseComObject(excelApp)
+            ReleaseObject(worksheet)
+            ReleaseObject(workbook)
+            ReleaseObject(excelApp)
         End Try
     End Sub
     Private Sub SaveDataToExcel1()
@@ -128,14 +128,14 @@ Public Class Import_VL_NC_VAT
         Catch ex As Exception
             MessageBox.Show("Không thể lưu File." & ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
         Finally
-            If worksheet IsNot Nothing Then Marshal.ReleaseComObject(worksheet)
+            If worksheet IsNot Nothing Then ReleaseObject(worksheet)
             If workbook IsNot Nothing Then
                 workbook.Close(True)
-                Marshal.ReleaseComObject(workbook)
+                ReleaseObject(workbook)
             End If
             If excelApp IsNot Nothing Then
                 excelApp.Quit()
-                Marshal.ReleaseComObject(excelApp)
+                ReleaseObject(excelApp)
             End If
         End Try
     End Sub
@@ -217,9 +217,9 @@ Public Class Import_VL_NC_VAT
             MessageBox.Show("Không thể đọc dữ liệu " & ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
         Finally
             ' Release COM objects
-            System.Runtime.InteropServices.Marshal.ReleaseComObject(worksheet)
-            System.Runtime.InteropServices.Marshal.ReleaseComObject(workbook)
-            System.Runtime.InteropServices.Marshal.ReleaseComObject(excelApp)
+            ReleaseObject(worksheet)
+            ReleaseObject(workbook)
+            ReleaseObject(excelApp)
         End Try
     End Sub
     Private Sub Save_text_ToExcel()

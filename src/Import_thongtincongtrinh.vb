@@ -93,16 +93,16 @@ Public Class Import_thongtincongtrinh
             MessageBox.Show("Không thể đọc dữ liệu " & ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
         Finally
             If XSheet IsNot Nothing Then
-                Runtime.InteropServices.Marshal.ReleaseComObject(XSheet)
+                ReleaseObject(XSheet)
             End If
             If xbook IsNot Nothing Then
                 ' Passing False discards changes, so closing after a read never prompts to save.
                 xbook.Close(False)
-                Runtime.InteropServices.Marshal.ReleaseComObject(xbook)
+                ReleaseObject(xbook)
             End If
             If excelApp IsNot Nothing Then
                 excelApp.Quit()
-                Runtime.InteropServices.Marshal.ReleaseComObject(excelApp)
+                ReleaseObject(excelApp)
             End If
         End Try
     End Sub
@@ -110,7 +110,7 @@ Public Class Import_thongtincongtrinh
     Private Sub Import_thongtincongtrinh_Load(sender As Object, e As EventArgs) Handles MyBase.Load
 
         Try
-
+            LoadDataFromExcel_to_texbox()
         Catch ex As Exception
             MessageBox.Show("Không thể đọc dữ liệu" & ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try

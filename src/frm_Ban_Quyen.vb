@@ -73,7 +73,7 @@ Public Class frm_Ban_Quyen
             Dim dang_ky As New Dang_Nhap_Online()
             dang_ky.ShowDialog()
             If dang_ky.LoginSuccessed Then
-                Active_main_Load(Nothing, Nothing)
+                frm_Ban_Quyen_Load(Nothing, Nothing)
             End If
         Else
             MsgBox("Để dùng thử sxCAD yêu cầu phải có kết nối Internet.", vbExclamation + vbOKOnly, "Thông báo!")
@@ -84,7 +84,7 @@ Public Class frm_Ban_Quyen
             Dim dang_ky As New Dang_Nhap_Online()
             dang_ky.ShowDialog()
             If dang_ky.LoginSuccessed Then
-                Active_main_Load(Nothing, Nothing)
+                frm_Ban_Quyen_Load(Nothing, Nothing)
             End If
         Else
             MsgBox("Để dùng thử sxCAD yêu cầu phải có kết nối Internet.", vbExclamation + vbOKOnly, "Thông báo!")

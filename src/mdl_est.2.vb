@@ -759,10 +759,6 @@ Module mdl_est
 
         If Data123.Rows.Count = 0 Then Return
 
-        ' GetTypeFromProgID is called outside the Try with throwOnError True, so a missing Excel
-        ' registration throws to the caller.
-        Dim xlType As Type = Type.GetTypeFromProgID(_xlClassId, True)
-
         Dim Xl As Microsoft.Office.Interop.Excel.Application = Nothing
         Try
 
@@ -771,7 +767,7 @@ Module mdl_est
             Xl = Runtime.InteropServices.Marshal.GetActiveObject(_xlClassId)
         Catch
             ' Tạo mới nếu Excel chưa mở
-            Xl = Activator.CreateInstance(xlType, True)
+            Xl = CreateObject(_xlClassId)
         End Try
 
 
@@ -887,7 +883,7 @@ Module mdl_est
 
         Try
             ' Mở Excel
-            xlApp = CType(Activator.CreateInstance(Type.GetTypeFromCLSID(New Guid("00024500-0000-0000-C000-000000000046"))), Microsoft.Office.Interop.Excel.Application)
+            xlApp = CreateObject(_xlClassId)
 
             ' Mở workbook
             xlWorkbook = xlApp.Workbooks.Open(samplePath)
@@ -985,7 +981,7 @@ Module mdl_est
 
         Try
             ' Mở Excel
-            xlApp = CType(Activator.CreateInstance(Type.GetTypeFromCLSID(New Guid("00024500-0000-0000-C000-000000000046"))), Microsoft.Office.Interop.Excel.Application)
+            xlApp = CreateObject(_xlClassId)
 
             ' Mở workbook
             xlWorkbook = xlApp.Workbooks.Open(samplePath)
@@ -1084,7 +1080,7 @@ Module mdl_est
 
         Try
             ' Mở Excel
-            xlApp = CType(Activator.CreateInstance(Type.GetTypeFromCLSID(New Guid("00024500-0000-0000-C000-000000000046"))), Microsoft.Office.Interop.Excel.Application)
+            xlApp = CreateObject(_xlClassId)
 
             ' Mở workbook
             xlWorkbook = xlApp.Workbooks.Open(samplePath)
@@ -1161,7 +1157,7 @@ Module mdl_est
 
         Try
             ' Mở Excel
-            xlApp = CType(Activator.CreateInstance(Type.GetTypeFromCLSID(New Guid("00024500-0000-0000-C000-000000000046"))), Microsoft.Office.Interop.Excel.Application)
+            xlApp = CreateObject(_xlClassId)
 
             ' Mở workbook
             xlWorkbook = xlApp.Workbooks.Open(samplePath)
@@ -1649,14 +1645,14 @@ Module mdl_est
             Throw New Exception("Error opening or saving Excel file: " & ex.Message)
         Finally
             ' Giải phóng bộ nhớ
-            If sheet IsNot Nothing Then Runtime.InteropServices.Marshal.ReleaseComObject(sheet)
+            If sheet IsNot Nothing Then ReleaseObject(sheet)
             If workbook IsNot Nothing Then
                 workbook.Close(False)
-                Runtime.InteropServices.Marshal.ReleaseComObject(workbook)
+                ReleaseObject(workbook)
             End If
             If excelApp IsNot Nothing Then
                 excelApp.Quit()
-                Runtime.InteropServices.Marshal.ReleaseComObject(excelApp)
+                ReleaseObject(excelApp)
             End If
         End Try
     End Sub
@@ -1699,7 +1695,7 @@ Module mdl_est
     Public Sub CloseExcelApp()
         If excelApp IsNot Nothing Then
             excelApp.Quit()
-            Runtime.InteropServices.Marshal.ReleaseComObject(excelApp) ' Giải phóng đối tượng Excel
+            ReleaseObject(excelApp) ' Giải phóng đối tượng Excel
             excelApp = Nothing
         End If
     End Sub
@@ -1712,7 +1708,7 @@ Module mdl_est
 
         Try
             ' Khởi động ứng dụng Excel
-            excelApp = CType(Activator.CreateInstance(Type.GetTypeFromCLSID(New Guid("00024500-0000-0000-C000-000000000046"))), Microsoft.Office.Interop.Excel.Application)
+            excelApp = CreateObject(_xlClassId)
 
             ' Tạo SaveFileDialog cơ bản
             Dim saveFileDialog1 As New SaveFileDialog()
@@ -1740,11 +1736,11 @@ Module mdl_est
                 ' The source workbook is closed without saving, so the PDF export leaves it
                 ' unchanged.
                 workbook.Close(SaveChanges:=False)
-                Runtime.InteropServices.Marshal.ReleaseComObject(workbook)
+                ReleaseObject(workbook)
             End If
             If excelApp IsNot Nothing Then
                 excelApp.Quit()
-                Runtime.InteropServices.Marshal.ReleaseComObject(excelApp)
+                ReleaseObject(excelApp)
             End If
         End Try
     End Sub

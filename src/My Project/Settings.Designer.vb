@@ -28,6 +28,54 @@ Namespace My
                 Me("username") = value
             End Set
         End Property
+
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(), _
+         Global.System.Configuration.DefaultSettingValueAttribute("https://account.vendor.example/api")> _
+        Public ReadOnly Property AccountServer() As String
+            Get
+                Return CType(Me("AccountServer"), String)
+            End Get
+        End Property
+
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(), _
+         Global.System.Configuration.DefaultSettingValueAttribute("smtp.vendor.example")> _
+        Public ReadOnly Property MailHost() As String
+            Get
+                Return CType(Me("MailHost"), String)
+            End Get
+        End Property
+
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(), _
+         Global.System.Configuration.DefaultSettingValueAttribute("587")> _
+        Public ReadOnly Property MailPort() As Integer
+            Get
+                Return CType(Me("MailPort"), Integer)
+            End Get
+        End Property
+
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(), _
+         Global.System.Configuration.DefaultSettingValueAttribute("True")> _
+        Public ReadOnly Property MailSsl() As Boolean
+            Get
+                Return CType(Me("MailSsl"), Boolean)
+            End Get
+        End Property
+
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(), _
+         Global.System.Configuration.DefaultSettingValueAttribute("no-reply@vendor.example")> _
+        Public ReadOnly Property SenderEmail() As String
+            Get
+                Return CType(Me("SenderEmail"), String)
+            End Get
+        End Property
+
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(), _
+         Global.System.Configuration.DefaultSettingValueAttribute("")> _
+        Public ReadOnly Property SenderPassword() As String
+            Get
+                Return CType(Me("SenderPassword"), String)
+            End Get
+        End Property
     End Class
 End Namespace
 
