@@ -103,7 +103,6 @@ Partial Public Class DuToanFrm
         cl_DM_NC_MH.DataSource = DGT.Where(Function(x) x.LoaiDinhMuc = LoaiDinhMuc.NC).Select(Function(x) x.MaHieu).ToList
         cl_DM_M_MH.DataSource = DGT.Where(Function(x) x.LoaiDinhMuc = LoaiDinhMuc.M).Select(Function(x) x.MaHieu).ToList
         DMS = TaiFileDinhMuc.TaiFile(Nothing)
-        dgvDMS.DataSource = DMS
 
         ' Quantities come from ExternalDKL when it has items, otherwise from KLS matched against
         ' DMS, otherwise from demo data.
@@ -112,6 +111,8 @@ Partial Public Class DuToanFrm
         Else
             DKL = If(KLS IsNot Nothing AndAlso KLS.Count <> 0, TaiFileDinhMuc.TaiFileKhoiLuong(DMS, KLS), TaiFileDinhMuc.TaiFileKhoiLuongDemo(DMS))
         End If
+        ' The norms are shown once DKL matches them, since selecting a norm reads DKL by its index.
+        dgvDMS.DataSource = DMS
         dgvKhoiLuong.DataSource = DKL
 
         ' Runs last because it needs DGT, DMS and DKL already loaded.

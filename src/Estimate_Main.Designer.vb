@@ -128,7 +128,7 @@ Partial Class Estimate_Main
         Me.btn_them_tang = NewButton(Me.tpTruc, "Thêm tầng", 232, 512, 110)
 
         'The take-off table
-        Me.Data123 = New DataGridView With {.Name = "Data123", .Dock = DockStyle.Fill, .RowHeadersVisible = False}
+        Me.Data123 = New DataGridView With {.Name = "Data123", .Dock = DockStyle.Fill, .RowHeadersVisible = False, .AllowUserToAddRows = False}
         For Each h In TaoTieuDeBangKhoiLuong()(0)
             Me.Data123.Columns.Add(New DataGridViewTextBoxColumn With {.HeaderText = h, .Name = h, .SortMode = DataGridViewColumnSortMode.NotSortable})
         Next

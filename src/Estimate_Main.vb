@@ -36,10 +36,20 @@ Public Class Estimate_Main
         SYS_LIST_MONG_COC = New List(Of Mong_Coc)
         SYS_LIST_GIANG_MONG = New List(Of Giang_mong)
         SYS_LIST_NUOC_TUHOAI_HAM = New List(Of Nuoc_Tuhoai_Ham)
+        SYS_LIST_COT = New List(Of Cot)
         SYS_LIST_COTKCT = New List(Of CotKCT)
+        SYS_LIST_DAM = New List(Of dam)
         SYS_LIST_DAMKCT = New List(Of damKCT)
+        SYS_LIST_SAN = New List(Of san)
+        SYS_LIST_THANGBO = New List(Of thangbo)
         SYS_LIST_THANGKCT = New List(Of ThangKCT)
+        SYS_LIST_TUONG = New List(Of Tuong)
+        SYS_LIST_OP_LAT = New List(Of op_lat)
+        SYS_LIST_TRAN = New List(Of tran)
         SYS_LIST_TRAN1 = New List(Of tran1)
+        SYS_LIST_MAI = New List(Of mai)
+        SYS_LIST_NOITHAT = New List(Of noithat)
+        SYS_LIST_CODIEN = New List(Of codien)
     End Sub
 
 #Region "Khối lượng"

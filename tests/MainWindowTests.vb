@@ -1,8 +1,33 @@
+Imports Estimate.DuToan
+
 Public Class MainWindowTests
+    ''' <summary>The program's main window, with no state saved by an earlier run, shown.</summary>
+    Public Shared Function OpenMainWindow() As Estimate_Main
+        Directory.CreateDirectory(PATH_FORM_SETTINGS)
+        For Each f In Directory.GetFiles(PATH_FORM_SETTINGS, "Estimate_Main.*")
+            File.Delete(f)
+        Next
+        Dim main = Global.Estimate.My.MyProject.Forms.Estimate_Main
+        main.Show()
+        Return main
+    End Function
+
+    ''' <summary>A two-storey town house of 10 m × 15 m, with the footings window's default footing M1.</summary>
+    Public Shared Function TownHouseTakeOff() As Estimate_Main
+        Dim main = OpenMainWindow()
+        main.cbo_loai_cong_trinh.Text = "Nhà phố"
+        main.txt_dai_X.Text = "10000"
+        main.txt_dai_Y.Text = "15000"
+        main.txt_so_tang.Text = "2"
+        Press(main.btn_tao_truc)
+        Drive(Sub() Press(main.mnuMongDon), Use(Of vidu)(Sub(v) Press(v.btn_them_md)))
+        Press(main.btn_tinh)
+        Return main
+    End Function
+
     <Fact>
     Sub MainWindowOpensAndCloses()
-        Dim main As New Estimate_Main()
-        main.Show()
+        Dim main = OpenMainWindow()
         Application.DoEvents()
         Assert.True(main.Visible)
         Assert.NotNull(main.MainMenuStrip)
@@ -12,10 +37,106 @@ Public Class MainWindowTests
 
     <Fact>
     Sub HelpMenuOpensTheAuthorWindow()
-        Using main As New Estimate_Main()
-            main.Show()
-            Dim shown = CloseModal(Of frm_tacgia)(Sub() main.mnuTacGia.PerformClick())
-            Assert.NotNull(shown)
-        End Using
+        Dim main = OpenMainWindow()
+        Drive(Sub() Press(main.mnuTacGia), Use(Of frm_tacgia)(Sub(f) Assert.True(f.Visible)))
+        main.Close()
+    End Sub
+
+    <Fact>
+    Sub TakeOffOfATownHouseGivesTheComponentsQuantities()
+        Dim main = TownHouseTakeOff()
+        ' DKL lines up with the norms, one entry each, in their order.
+        Dim dms = TaiFileDinhMuc.TaiFile()
+        Assert.Equal(dms.Select(Function(x) x.MaHieu), main.DKL.Select(Function(x) x.MaHieu))
+        ' Footing M1 (12 footings of 1.5 × 1.6 m, 1.75 m deep, 1.2 m neck): 80% of the dug prismoid
+        ' 12 × 1.75/6 × (1.5×1.6 + 4.2×4.4 + 2.7×2.8) by machine.
+        Assert.Equal(79.632, main.DKL(0).KhoiLuong, 3)
+        Assert.Equal("MÓNG ĐƠN", main.DKL(0).HangMuc)
+        ' 3 × 4 axes give 12 columns 0.22 × 0.3, 7.8 m less one 0.5 m beam high, through 2 slabs of 0.1 m.
+        Assert.Equal(12 * 7.3 * 2 * 0.52 - 2 * 0.1 * 2 * 0.52, main.DKL(56).KhoiLuong, 3)
+        Assert.Equal(12 * (7.3 * 0.22 * 0.3 - 2 * 0.1 * 0.22 * 0.3), main.DKL(58).KhoiLuong, 4)
+        ' Nhà phố, 2 storeys: 3 bathrooms of 4.5 m² floor tiles.
+        Assert.Equal(13.5, main.DKL(80).KhoiLuong, 3)
+        ' The table shows each norm's row, its formula below it, and the total beside it.
+        Dim rows = main.Data123.Rows.Cast(Of DataGridViewRow).ToList
+        Dim footing = rows.First(Function(r) CStr(r.Cells(0).Value) = "AB.25112")
+        Assert.Equal(Draws.ToStr(79.632, 2), footing.Cells(3).Value)
+        Assert.StartsWith("80%*12*", CStr(rows(rows.IndexOf(footing) + 1).Cells(1).Value))
+        Assert.Contains(rows, Function(r) CStr(r.Cells(1).Value) = "CỘT")
+        Dim total = rows.Where(Function(r) r.Cells.Count = 6 AndAlso CStr(r.Cells(5).Value) <> "").Sum(Function(r) Double.Parse(CStr(r.Cells(5).Value).Replace(",", "")))
+        Assert.True(total > 0)
+        Assert.Contains(total.ToString("#,##0"), main.lbl_tong_cong.Text)
+        main.Close()
+    End Sub
+
+    <Fact>
+    Sub ProjectSavedAndReopenedGivesTheSameInputsComponentsAndTable()
+        Dim main = TownHouseTakeOff()
+        Dim file = Path.Combine(TempFolder(), "nha pho.est")
+        Dim table = main.Data123.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells(1).Value)).ToList
+        Dim footing = SYS_LIST_MONG_DON.Single().Ten_md
+        Drive(Sub() Press(main.mnuLuu), ChooseFile(file), Reply(DialogResult.OK))
+        main.txt_dai_X.Text = "20000"
+        main.Liv_X.Items.Clear()
+        SYS_LIST_MONG_DON.Clear()
+        main.Data123.Rows.Clear()
+        Drive(Sub() Press(main.mnuMo), ChooseFile(file))
+        Assert.Equal("10000", main.txt_dai_X.Text)
+        Assert.Equal(3, main.Liv_X.Items.Count)
+        Assert.Equal(footing, SYS_LIST_MONG_DON.Single().Ten_md)
+        Assert.Equal(table, main.Data123.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells(1).Value)))
+        main.Close()
+    End Sub
+
+    <Fact>
+    Sub NewProjectLoadsTheSampleProject()
+        Dim main = OpenMainWindow()
+        Press(main.mnuMoi)
+        ' The sample holds a component of every kind no input creates, a strip footing among them.
+        Assert.NotEmpty(SYS_LIST_MONG_BANG)
+        Assert.True(main.DKL(8).KhoiLuong > 0)
+        Assert.True(main.DKL(59).KhoiLuong > 0)
+        main.Close()
+    End Sub
+
+    <Fact>
+    Sub ChosenNormBecomesARowOfTheTableAndOfDKL()
+        Dim main = TownHouseTakeOff()
+        Dim before = main.DKL(93).KhoiLuong
+        Drive(Sub() Press(main.mnuTimMaHieu),
+              Use(Of FrmTimMaHieu)(Sub(f)
+                                        Member(Of TextBox)(f, "txtSearch").Text = "thạch cao khung"
+                                        Press(AllControls(f).OfType(Of Button).First(Function(b) b.Text.Contains("Chèn")))
+                                    End Sub))
+        Dim last = main.Data123.Rows.Cast(Of DataGridViewRow).Last()
+        Assert.Equal("AK.64110", last.Cells(0).Value)
+        Assert.Equal(before + 1, main.DKL(93).KhoiLuong)
+        main.Close()
+    End Sub
+
+    <Fact>
+    Sub EstimateWindowFromTheMenuPricesTheTakeOff()
+        Dim main = TownHouseTakeOff()
+        Press(main.mnuDuToan)
+        Dim frm = Application.OpenForms.OfType(Of DuToanFrm).Single()
+        Dim priced = Member(Of DataGridView)(frm, "dgvDonGia").Rows.Cast(Of DataGridViewRow).Select(Function(r) CType(r.DataBoundItem, DinhMuc)).ToList
+        Assert.Equal(main.DKL.Where(Function(x) x.KhoiLuong > 0.00001).Select(Function(x) x.MaHieu), priced.Select(Function(x) x.MaHieu))
+        Assert.All(priced, Sub(x) Assert.True(x.DonGia > 0 AndAlso Math.Abs(x.ThanhTien - x.DonGia * x.KhoiLuong) < 0.01))
+        frm.Close()
+        main.Close()
+    End Sub
+
+    <Fact>
+    Sub AIWindowReadsTheTableAsCsvAndHidesOnClose()
+        Dim main = TownHouseTakeOff()
+        Press(main.mnuAI)
+        Dim chat = Application.OpenForms.OfType(Of FrmAIChat).Single()
+        Dim csv = New AI_Assistant().Data123ToCSV(main.Data123)
+        Assert.Contains("AB.25112", csv)
+        chat.Close()
+        Assert.False(chat.IsDisposed)
+        Press(main.mnuAI)
+        Assert.Same(chat, Application.OpenForms.OfType(Of FrmAIChat).Single())
+        main.Close()
     End Sub
 End Class

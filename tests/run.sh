@@ -4,4 +4,4 @@ set -eo pipefail
 cd "$(dirname "$0")"
 dotnet build -nologo -v q Estimate.Tests.vbproj
 cd bin/Debug/net48
-MONO_IOMAP=all mono xunit.console.exe Estimate.Tests.dll "$@"
+MONO_IOMAP=all mono xunit.console.exe Estimate.Tests.dll -noshadow "$@"
