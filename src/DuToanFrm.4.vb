@@ -161,7 +161,7 @@ Partial Public Class DuToanFrm
         Next
         dgvDMS.DataSource = DMS
 
-        dgvDMS.CurrentCell = dgvDMS.Rows(DMS.IndexOf(NewDinhMuc) + 1).Cells(0)
+        dgvDMS.CurrentCell = dgvDMS.Rows(DMS.IndexOf(NewDinhMuc)).Cells(0)
     End Sub
 
     Private Sub bRemoveDM_Click(sender As Object, e As EventArgs) Handles bRemoveDM.Click

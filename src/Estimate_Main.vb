@@ -456,6 +456,10 @@ Public Class Estimate_Main
     Private Sub mnuMaHieuTuyChinh_Click(sender As Object, e As EventArgs) Handles mnuMaHieuTuyChinh.Click
         Dim dgt = TaiFileDinhMuc.TaiFileGiaThang()
         Dim dms = TaiFileDinhMuc.TaiFile()
+        ' The norms' resources are priced from the monthly prices, for the window's prices.
+        For Each r In dms.SelectMany(Function(x) x.VLNCM)
+            r.GiaThang = dgt.Where(Function(p) p.MaHieu = r.MaHieu).Select(Function(p) p.GiaThang).FirstOrDefault()
+        Next
         Dim ns = GetType(DinhMuc).GetType().Namespace
         Using frm As New FrmThemMaHieuTuyChinh(dgt, dms, Val(GetSetting(ns, "Setting", "cpGT", "10.0")), Val(GetSetting(ns, "Setting", "cpLN", "12.0")), Val(GetSetting(ns, "Setting", "cpVAT", "10.0")))
             Dim ketQua = frm.ShowDialog(Me)

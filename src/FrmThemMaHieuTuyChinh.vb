@@ -206,6 +206,7 @@ Public Class FrmThemMaHieuTuyChinh
         ' Remove at the selected index before LoadDMSList clears the list box, which drops the
         ' selection.
         _DMS.RemoveAt(lbDMS.SelectedIndex)
+        DeletedMaHieu = dm.MaHieu
         ' STT is renumbered 1-based so the saved file has no gap where the row was removed.
         For i As Integer = 0 To _DMS.Count - 1
             _DMS(i).STT = (i + 1).ToString

@@ -8,29 +8,40 @@ Module UiTest
     Public ReadOnly Shown As New List(Of String)
 
     ''' <summary>
-    ''' Runs an action that opens modal windows, handing each new one, in order, to the next step
-    ''' (which must close it). Fails if a step is left over.
+    ''' Runs an action that opens modal windows, handing each new one, in order, to the next step.
+    ''' Fails if a step is left over or throws.
     ''' </summary>
     Sub Drive(action As Action, ParamArray steps As Action(Of Form)())
         Dim queue As New Queue(Of Action(Of Form))(steps)
-        Dim handled As New HashSet(Of Form)
+        ' Windows handled so far: False while a step works on one, True once its step has left it
+        ' open and unanswered, when it can take a later step.
+        Dim again As New Dictionary(Of Form, Boolean)
+        Dim failure As Exception = Nothing
         Dim timer As New Timer With {.Interval = 50}
         Dim deadline = Date.Now.AddSeconds(30)
         AddHandler timer.Tick, Sub()
                                    ' A window no step closes would wait for ever: past the deadline every one is closed.
-                                   If Date.Now > deadline Then
+                                   If Date.Now > deadline OrElse failure IsNot Nothing Then
                                        For Each stuck In Application.OpenForms.Cast(Of Form).Where(Function(x) x.Modal).ToList
                                            stuck.Close()
                                        Next
                                    End If
                                    If queue.Count = 0 Then Return
-                                   Dim f = Application.OpenForms.Cast(Of Form).LastOrDefault(Function(x) x.Modal AndAlso x.Visible AndAlso Not handled.Contains(x))
+                                   Dim f = Application.OpenForms.Cast(Of Form).LastOrDefault(Function(x) x.Modal AndAlso x.Visible AndAlso (Not again.ContainsKey(x) OrElse again(x)))
                                    If f Is Nothing Then Return
-                                   handled.Add(f)
+                                   again(f) = False
+                                   Dim before = f.DialogResult
                                    Dim text = TryCast(f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)?.GetValue(f), String)
                                    Shown.Add(f.Text & If(text Is Nothing, "", ": " & text))
                                    Dim [step] = queue.Dequeue()
-                                   f.BeginInvoke(Sub() [step](f))
+                                   f.BeginInvoke(Sub()
+                                                     Try
+                                                         [step](f)
+                                                     Catch ex As Exception
+                                                         failure = If(failure, ex)
+                                                     End Try
+                                                     again(f) = f.Visible AndAlso f.DialogResult = before
+                                                 End Sub)
                                End Sub
         Shown.Clear()
         timer.Start()
@@ -39,6 +50,7 @@ Module UiTest
         Finally
             timer.Dispose()
         End Try
+        If failure IsNot Nothing Then Throw New Exception("A step failed", failure)
         Assert.True(queue.Count = 0, "Windows expected but not shown: " & queue.Count & "; shown: " & String.Join(" | ", Shown))
     End Sub
 
