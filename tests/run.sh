@@ -3,5 +3,6 @@
 set -eo pipefail
 cd "$(dirname "$0")"
 dotnet build -nologo -v q Estimate.Tests.vbproj
+export PATH="$PWD/../stubs/explorer:$PATH"
 cd bin/Debug/net48
 MONO_IOMAP=all mono xunit.console.exe Estimate.Tests.dll -noshadow "$@"

@@ -146,10 +146,9 @@ Namespace Microsoft.Office.Interop.Excel
             Return wb
         End Function
 
+        ''' <summary>The workbook in a file, read whole: ClosedXML reads its source again when saving.</summary>
         Private Shared Function Load(file As String) As XLWorkbook
-            Using s As New FileStream(file, FileMode.Open, FileAccess.Read)
-                Return New XLWorkbook(s)
-            End Using
+            Return New XLWorkbook(New MemoryStream(IO.File.ReadAllBytes(file)))
         End Function
     End Class
 
@@ -176,10 +175,11 @@ Namespace Microsoft.Office.Interop.Excel
             End Get
         End Property
 
+        ''' <summary>Saves through a stream kept open, since ClosedXML reads the last one again on the next save.</summary>
         Friend Sub WriteTo(file As String)
-            Using s As New FileStream(file, FileMode.Create)
-                XL.SaveAs(s)
-            End Using
+            Dim s As New MemoryStream
+            XL.SaveAs(s)
+            IO.File.WriteAllBytes(file, s.ToArray())
         End Sub
 
         Public Sub Save()
@@ -323,9 +323,9 @@ Namespace Microsoft.Office.Interop.Excel
             End Get
         End Property
 
-        ''' <summary>Formulas are worked out whenever a value is read, so this only clears stale results.</summary>
+        ' ClosedXML works a formula out whenever its value is read after a change, so there is
+        ' nothing left to calculate here.
         Public Sub Calculate()
-            XL.Workbook.RecalculateAllFormulas()
         End Sub
 
         Public Sub Activate()
@@ -369,6 +369,7 @@ Namespace Microsoft.Office.Interop.Excel
             Get
                 If R1 = 1 AndAlso R2 = XLHelper.MaxRowNumber Then Return Parent.XL.Columns(C1, C2).Style
                 If C1 = 1 AndAlso C2 = XLHelper.MaxColumnNumber Then Return Parent.XL.Rows(R1, R2).Style
+                If R1 = R2 AndAlso C1 = C2 Then Return First.Style
                 Return XL.Style
             End Get
         End Property
@@ -463,10 +464,15 @@ Namespace Microsoft.Office.Interop.Excel
             Set(value As Object)
                 ' A text starting with "=" is a formula, in R1C1 form when it uses R[..]C[..] references.
                 Dim formula = TryCast(value, String)
-                For Each c In XL.Cells()
+                For Each c In If(R1 = R2 AndAlso C1 = C2, {First}, XL.Cells())
                     If formula IsNot Nothing AndAlso formula.StartsWith("=") Then
                         If Regex.IsMatch(formula, "(?<![A-Za-z_$])R(\[-?\d+\]|\d+)?C(\[-?\d+\]|\d+)?(?![A-Za-z_(])") Then
                             c.FormulaR1C1 = formula.Substring(1)
+                            ' Excel turns a range written bottom to top, such as I12:I7, round to I7:I12.
+                            c.FormulaA1 = Regex.Replace(c.FormulaA1, "(\$?[A-Z]+)(\$?)(\d+):(\$?[A-Z]+)(\$?)(\d+)",
+                                                        Function(m) If(CInt(m.Groups(3).Value) > CInt(m.Groups(6).Value),
+                                                                       m.Groups(1).Value & m.Groups(5).Value & m.Groups(6).Value & ":" & m.Groups(4).Value & m.Groups(2).Value & m.Groups(3).Value,
+                                                                       m.Value))
                         Else
                             c.FormulaA1 = formula.Substring(1)
                         End If
@@ -641,7 +647,7 @@ Namespace Microsoft.Office.Interop.Excel
 
         Public Property Bold As Boolean
             Get
-                Return _range.XL.FirstCell().Style.Font.Bold
+                Return _range.Parent.XL.Cell(_range.R1, _range.C1).Style.Font.Bold
             End Get
             Set(value As Boolean)
                 _range.Styled.Font.Bold = value
@@ -650,7 +656,7 @@ Namespace Microsoft.Office.Interop.Excel
 
         Public Property Italic As Boolean
             Get
-                Return _range.XL.FirstCell().Style.Font.Italic
+                Return _range.Parent.XL.Cell(_range.R1, _range.C1).Style.Font.Italic
             End Get
             Set(value As Boolean)
                 _range.Styled.Font.Italic = value
@@ -659,7 +665,7 @@ Namespace Microsoft.Office.Interop.Excel
 
         Public Property Size As Double
             Get
-                Return _range.XL.FirstCell().Style.Font.FontSize
+                Return _range.Parent.XL.Cell(_range.R1, _range.C1).Style.Font.FontSize
             End Get
             Set(value As Double)
                 _range.Styled.Font.FontSize = value
