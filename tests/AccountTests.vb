@@ -1,0 +1,204 @@
+Imports System.Net.NetworkInformation
+
+''' <summary>
+''' The account windows against the account server and mail server stand-ins that tests/run.sh
+''' starts on 127.0.0.1, each test with a new e-mail address and no stored sign-in.
+''' </summary>
+Public Class AccountTests
+    Implements IDisposable
+
+    Private ReadOnly _email As String = "u" & Guid.NewGuid().ToString("N").Substring(0, 10) & "@test.example"
+    Private ReadOnly _mail As String = Environment.GetEnvironmentVariable("ESTIMATE_MAIL_DIR")
+
+    Shared Sub New()
+        ' The account and mail servers are the stand-ins that tests/run.sh starts on this machine.
+        With Global.Estimate.My.MySettings.Default
+            .Item("AccountServer") = "http://127.0.0.1:5080/"
+            .Item("MailHost") = "127.0.0.1"
+            .Item("MailPort") = 2525
+            .Item("MailSsl") = False
+        End With
+    End Sub
+
+    Public Sub New()
+        If File.Exists(Path_File_Store) Then File.Delete(Path_File_Store)
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        For Each f In Application.OpenForms.Cast(Of Form).ToList
+            f.Close()
+        Next
+    End Sub
+
+    ''' <summary>The messages the sign-up window answers with when its button is pressed.</summary>
+    Private Shared Function SignUp(f As Dang_ky_online, ParamArray replies As Action(Of Form)()) As List(Of String)
+        Drive(Sub() Press(f.btn_dang_ky), replies)
+        Return Shown.ToList
+    End Function
+
+    ''' <summary>A registered trial account for this test's e-mail address, signed in.</summary>
+    Private Sub Register(Optional password As String = "matkhau1")
+        Dim f As New Dang_ky_online
+        f.Show()
+        f.txtEmail.Text = _email
+        f.txtPassword.Text = password
+        f.txtPassword2.Text = password
+        f.txtName.Text = "Nguyễn Văn A"
+        f.txtPhone.Text = "0912345678"
+        f.txtAddress.Text = "Hà Nội"
+        f.rdo12Thang.Checked = True
+        SignUp(f, Reply(DialogResult.OK), Reply(DialogResult.OK))
+    End Sub
+
+    ''' <summary>The messages mailed to an address so far.</summary>
+    Private Function MailTo(address As String) As String()
+        Return Directory.GetFiles(_mail).Select(Function(m) File.ReadAllText(m)).Where(Function(m) m.Contains(address)).ToArray
+    End Function
+
+    <Fact>
+    Sub SignUpChecksItsFieldsInTurn()
+        Dim f As New Dang_ky_online
+        f.Show()
+        Dim message = Function() SignUp(f, Reply(DialogResult.OK)).Single()
+        Assert.EndsWith("Bạn chưa nhập địa chỉ Email", message())
+        f.txtEmail.Text = "khong-phai-email"
+        Assert.EndsWith("Địa chỉ email không hợp lệ", message())
+        f.txtEmail.Text = _email
+        f.txtPassword.Text = "a"
+        f.txtPassword2.Text = "b"
+        Assert.EndsWith("Hai mật khẩu không giống nhau", message())
+        f.txtPassword2.Text = "a"
+        f.txtName.Text = "A"
+        f.txtPhone.Text = "0912"
+        Assert.EndsWith("Số điện thoại không hợp lệ", message())
+        f.txtPhone.Text = "0912345678"
+        f.txtAddress.Text = "Huế"
+        f.rdoDungthu.Checked = False
+        Assert.EndsWith("Bạn chưa chọn hình thức đăng ký", message())
+        Assert.False(File.Exists(Path_File_Store))
+    End Sub
+
+    <Fact>
+    Sub SignUpCreatesTheAccountKeepsItSignedInAndMailsIt()
+        Register()
+        Assert.Equal(_email & "|" & md5("matkhau1"), File.ReadAllText(Path_File_Store))
+        Assert.Single(MailTo(_email))
+        ' The address is now taken.
+        Dim again As New Dang_ky_online
+        again.Show()
+        again.txtEmail.Text = _email
+        Assert.Contains("đã tồn tại trên hệ thống", SignUp(again, Reply(DialogResult.OK)).Single())
+        ' A trial on this device bars a second one.
+        Dim trial As New Dang_ky_online
+        trial.Show()
+        trial.txtEmail.Text = "trial" & _email
+        trial.txtPassword.Text = "x"
+        trial.txtPassword2.Text = "x"
+        trial.txtName.Text = "B"
+        trial.txtPhone.Text = "0912345678"
+        trial.txtAddress.Text = "Huế"
+        trial.rdoDungthu.Checked = True
+        SignUp(trial, Reply(DialogResult.OK), Reply(DialogResult.OK))
+        trial = New Dang_ky_online
+        trial.Show()
+        trial.txtEmail.Text = "trial2" & _email
+        trial.txtPassword.Text = "x"
+        trial.txtPassword2.Text = "x"
+        trial.txtName.Text = "C"
+        trial.txtPhone.Text = "0912345678"
+        trial.txtAddress.Text = "Huế"
+        trial.rdoDungthu.Checked = True
+        Assert.Contains("Thiết bị này đã đăng ký tài khoản: trial" & _email, SignUp(trial, Reply(DialogResult.OK)).Single())
+    End Sub
+
+    <Fact>
+    Sub SignInChecksThePasswordAsksBeforeTakingOverAndRemembersTheUser()
+        Register()
+        File.Delete(Path_File_Store)
+        Dim f As New Dang_Nhap_Online
+        f.Show()
+        f.txtEmail.Text = _email
+        f.txtPassword.Text = "sai"
+        Drive(Sub() Press(f.btn_dang_nhap), Reply(DialogResult.OK))
+        Assert.Contains("Sai tài khoản hoặc mật khẩu", Shown.Single())
+        Assert.False(f.LoginSuccessed)
+        ' Signed in on another machine: the window asks before taking the account over; Enter signs in too.
+        APIHelper.SendPostRequest(Of ResponsedData)("/createSession", New With {.username = _email, .macaddress = "OTHER"})
+        f.txtPassword.Text = "matkhau1"
+        Drive(Sub() f.GetType().GetMethod("OnKeyDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f, {New KeyEventArgs(Keys.Enter)}),
+              Reply(DialogResult.Yes), Reply(DialogResult.OK))
+        Assert.Contains("đăng nhập trên máy khác", Shown(0))
+        Assert.True(f.LoginSuccessed)
+        Assert.Equal(_email, Global.Estimate.My.MySettings.Default.username)
+        Assert.Equal(_email & "|" & md5("matkhau1"), File.ReadAllText(Path_File_Store))
+    End Sub
+
+    <Fact>
+    Sub ResetPasswordMailsANewOneThatSignsIn()
+        Register()
+        Dim f As New Lay_Lai_mat_khau
+        f.Show()
+        f.txtEmail.Text = _email
+        Drive(Sub() Press(f.btn_dang_nhap), Reply(DialogResult.Yes), Reply(DialogResult.OK))
+        ' A second mail, after the sign-up's, carries the new password; the old one no longer signs in.
+        Assert.Equal(2, MailTo(_email).Length)
+        Dim answer = APIHelper.SendPostRequest(Of ResponsedData)("/checkLoginApp", New With {.username = _email, .password = md5("matkhau1"), .macaddress = AESHelper.GetAllMacAddresses()})
+        Assert.Equal("401", answer.data)
+    End Sub
+
+    <Fact>
+    Sub ChangePasswordChecksItsFieldsAndKeepsTheNewSignIn()
+        Register()
+        Dim f As New Doi_Mat_Khau
+        f.Show()
+        Assert.Equal(_email, f.tbUser.Text)
+        f.txtpassold.Text = "matkhau1"
+        f.txtpassnew.Text = "moi1"
+        f.txtpassrenew.Text = "moi2"
+        Drive(Sub() Press(f.btn_cap_nhat), Reply(DialogResult.OK))
+        Assert.EndsWith("Hai mật khẩu mới không giống nhau", Shown.Single())
+        f.txtpassold.Text = "sai"
+        f.txtpassrenew.Text = "moi1"
+        Drive(Sub() Press(f.btn_cap_nhat), Reply(DialogResult.OK))
+        Assert.Contains("Mật khẩu cũ không đúng", Shown.Single())
+        f.txtpassold.Text = "matkhau1"
+        Drive(Sub() Press(f.btn_cap_nhat), Reply(DialogResult.OK))
+        Assert.Equal(_email & "|" & md5("moi1"), File.ReadAllText(Path_File_Store))
+    End Sub
+
+    <Fact>
+    Sub LicenceWindowShowsTheAccountUnlicensedAndSignsOut()
+        Register()
+        Dim f As New frm_Ban_Quyen
+        f.Show()
+        Assert.Contains("- Tên tài khoản: " & _email, f.txt_thong_tin_ban_quyen.Text)
+        Assert.Contains("Tình trạng: Đã hết hạn sử dụng", f.txt_thong_tin_ban_quyen.Text)
+        ' A signed-in account is not a licence: the licence checks stay closed.
+        Assert.False(f.Kiem_Tra_Ban_Quyen99())
+        Drive(Sub() Press(f.tsb_DangXuat), Reply(DialogResult.Yes))
+        Assert.False(File.Exists(Path_File_Store))
+        Assert.True(f.IsDisposed)
+    End Sub
+
+    <Fact>
+    Sub FeedbackReachesTheMailServer()
+        Dim before = MailTo("feedback@vendor.example").Length
+        Dim f As New GopY
+        f.Show()
+        f.txtName.Text = "Khách"
+        f.txtEmailGui.Text = _email
+        f.txtNoiDung.Text = "Góp ý"
+        Drive(Sub() Press(f.btn_dang_ky), Reply(DialogResult.OK))
+        Assert.Equal(1, MailTo("feedback@vendor.example").Length - before)
+    End Sub
+
+    <Fact>
+    Sub EmailFormatAndConnectionChecks()
+        Assert.True(IsValidEmailFormat("a.b@c.vn"))
+        Assert.False(IsValidEmailFormat("a@b"))
+        Assert.False(IsValidEmailFormat("a b@c.vn"))
+        ' The wininet.dll stand-in answers from this machine's interfaces.
+        Assert.Equal(NetworkInterface.GetAllNetworkInterfaces().Any(Function(n) n.OperationalStatus = OperationalStatus.Up AndAlso n.NetworkInterfaceType <> NetworkInterfaceType.Loopback),
+                     IsConnectedToInternet())
+    End Sub
+End Class
