@@ -10,17 +10,8 @@ Public Class AccountTests
     Private ReadOnly _email As String = "u" & Guid.NewGuid().ToString("N").Substring(0, 10) & "@test.example"
     Private ReadOnly _mail As String = Environment.GetEnvironmentVariable("ESTIMATE_MAIL_DIR")
 
-    Shared Sub New()
-        ' The account and mail servers are the stand-ins that tests/run.sh starts on this machine.
-        With Global.Estimate.My.MySettings.Default
-            .Item("AccountServer") = "http://127.0.0.1:5080/"
-            .Item("MailHost") = "127.0.0.1"
-            .Item("MailPort") = 2525
-            .Item("MailSsl") = False
-        End With
-    End Sub
-
     Public Sub New()
+        UseStandIns()
         If File.Exists(Path_File_Store) Then File.Delete(Path_File_Store)
     End Sub
 

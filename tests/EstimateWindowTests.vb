@@ -5,6 +5,7 @@ Public Class EstimateWindowTests
     Implements IDisposable
 
     Public Sub New()
+        UseStandIns()
         Files.ResetSampleFile(LoaiFile.All)
     End Sub
 

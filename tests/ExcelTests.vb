@@ -11,6 +11,7 @@ Public Class ExcelTests
     Private ReadOnly _shown As String = TempFolder()
 
     Public Sub New()
+        UseStandIns()
         Dim source = Path.Combine(Files.AssemblyDirectory, "..", "..", "..", "..", "src")
         File.Copy(Path.Combine(source, "Data", "Data.esp"), excelFilePath, True)
         File.Copy(Path.Combine(source, "SampleFile.xlsx"), excelFilePath_Full, True)

@@ -75,6 +75,16 @@ Module UiTest
                End Sub
     End Function
 
+    ''' <summary>Points the account and mail settings at the stand-ins that tests/run.sh starts on this machine.</summary>
+    Sub UseStandIns()
+        With Global.Estimate.My.MySettings.Default
+            .Item("AccountServer") = "http://127.0.0.1:5080/"
+            .Item("MailHost") = "127.0.0.1"
+            .Item("MailPort") = 2525
+            .Item("MailSsl") = False
+        End With
+    End Sub
+
     Function AllControls(c As Control) As IEnumerable(Of Control)
         Return c.Controls.Cast(Of Control).SelectMany(Function(x) {x}.Concat(AllControls(x)))
     End Function
