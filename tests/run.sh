@@ -13,4 +13,6 @@ trap 'kill $account $mail 2>/dev/null' EXIT
 sleep 2
 export PATH="$PWD/../stubs/explorer:$PATH"
 cd bin/Debug/net48
-MONO_IOMAP=all mono xunit.console.exe Estimate.Tests.dll -noshadow "$@"
+# Mono can fail while finalizing windows at exit, after the runner has reported: the report decides.
+MONO_IOMAP=all mono xunit.console.exe Estimate.Tests.dll -noshadow -appdomains denied "$@" | tee ../../../run.log || true
+grep -Eq "Total: [0-9]+, Errors: 0, Failed: 0," ../../../run.log

@@ -631,8 +631,8 @@ Namespace Microsoft.Office.Interop.Excel
         ''' <summary>Puts the cells' text on the clipboard, tab-separated, a line a row.</summary>
         Public Sub Copy()
             Dim sb As New StringBuilder
-            For Each row In Parent.XL.Range(R1, C1, R2, C2).Rows()
-                sb.Append(String.Join(vbTab, row.Cells().Select(Function(c) c.GetFormattedString()))).Append(vbCrLf)
+            For Each line In Parent.XL.Range(R1, C1, R2, C2).Rows()
+                sb.Append(String.Join(vbTab, line.Cells().Select(Function(c) c.GetFormattedString()))).Append(vbCrLf)
             Next
             Clipboard.SetText(sb.ToString)
         End Sub
