@@ -133,6 +133,8 @@ Public Class MainWindowTests
         Dim chat = Application.OpenForms.OfType(Of FrmAIChat).Single()
         Dim csv = New AI_Assistant().Data123ToCSV(main.Data123)
         Assert.Contains("AB.25112", csv)
+        ' The assistant's key is left empty, so it answers that none is set.
+        Assert.StartsWith("⚠️ Chưa cài đặt API Key", New AI_Assistant().AskAI("Tổng chi phí?", csv))
         chat.Close()
         Assert.False(chat.IsDisposed)
         Press(main.mnuAI)
