@@ -19,6 +19,7 @@ Public Class AccountTests
         For Each f In Application.OpenForms.Cast(Of Form).ToList
             f.Close()
         Next
+        If File.Exists(Path_File_Store) Then File.Delete(Path_File_Store)
     End Sub
 
     ''' <summary>The messages the sign-up window answers with when its button is pressed.</summary>

@@ -136,6 +136,7 @@ Public Class EstimateWindowTests
 
     <Fact>
     Sub CopyButtonsAskForALicenceAndCopyBehindIt()
+        If File.Exists(Path_File_Store) Then File.Delete(Path_File_Store)
         Dim frm = OpenEstimate()
         Press(frm.btn_copy_excel_vatlieu)
         Assert.Contains(Application.OpenForms.Cast(Of Form), Function(f) TypeOf f Is Dang_ky_online)
