@@ -120,12 +120,6 @@ Namespace Microsoft.Office.Interop.Excel
             _app = app
         End Sub
 
-        Public ReadOnly Property Count As Integer
-            Get
-                Return Open_.Count
-            End Get
-        End Property
-
         ''' <summary>A new workbook, from the template file when one is given.</summary>
         Public Function Add(Optional Template As Object = Nothing) As Workbook
             Dim wb As Workbook
@@ -424,12 +418,6 @@ Namespace Microsoft.Office.Interop.Excel
             End Get
         End Property
 
-        Public ReadOnly Property EntireRow As Range
-            Get
-                Return New Range(Parent, R1, 1, R2, XLHelper.MaxColumnNumber, RangeKind.Rows)
-            End Get
-        End Property
-
         Public ReadOnly Property Count As Integer
             Get
                 Select Case _kind
@@ -494,12 +482,6 @@ Namespace Microsoft.Office.Interop.Excel
             Set(value As Object)
                 Value2 = value
             End Set
-        End Property
-
-        Public ReadOnly Property Text As String
-            Get
-                Return First.GetFormattedString()
-            End Get
         End Property
 
         Public Property NumberFormat As Object
