@@ -16,9 +16,10 @@ Public Class Dang_Nhap_Online
     End Sub
 
     Private Sub lblRegister_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles lblRegister.LinkClicked
-        Dim tmp As New Dang_ky_online
-        Me.Hide()
-        tmp.ShowDialog(Me)
+        Using tmp As New Dang_ky_online
+            Me.Hide()
+            tmp.ShowDialog(Me)
+        End Using
         Me.Show()
         Me.BringToFront()
         If Constants.ISREGISTER Then
@@ -64,6 +65,7 @@ Public Class Dang_Nhap_Online
         If result.data.ToString() = "200" Then
             'Lưu trạng thái đăng nhập
             StoreCurrentUserLogin(username, password)
+            Constants.username = username
             'Hiển thị menu
             Constants.ISLOGINDED = True
             MessageBox.Show(result.message, "Thông báo", MessageBoxButtons.OK, MessageBoxIcon.Information)
@@ -80,6 +82,7 @@ Public Class Dang_Nhap_Online
                 If resultrp.data.ToString() = "200" Then
                     'Lưu trạng thái đăng nhập
                     StoreCurrentUserLogin(username, password)
+                    Constants.username = username
                     'Hiển thị menu
                     Constants.ISLOGINDED = True
                     MessageBox.Show(resultrp.message, "Thông báo", MessageBoxButtons.OK, MessageBoxIcon.Information)

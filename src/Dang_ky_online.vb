@@ -150,18 +150,21 @@ Public Class Dang_ky_online
     End Sub
 
     Private Sub Button1_Click(sender As Object, e As EventArgs) Handles Button1.Click
-        Dim frm_dnnlhe As New Dang_Nhap_Online
-        frm_dnnlhe.ShowDialog()
+        Using frm_dnnlhe As New Dang_Nhap_Online
+            frm_dnnlhe.ShowDialog()
+        End Using
     End Sub
 
     Private Sub tsb_DangNhap_Click(sender As Object, e As EventArgs) Handles tsb_DangNhap.Click
-        Dim frm_dnnlhe As New Dang_Nhap_Online
-        frm_dnnlhe.ShowDialog()
+        Using frm_dnnlhe As New Dang_Nhap_Online
+            frm_dnnlhe.ShowDialog()
+        End Using
     End Sub
 
     Private Sub ToolStripLabel1_Click(sender As Object, e As EventArgs) Handles ToolStripLabel1.Click
-        Dim frm_dnnlhe As New Dang_Nhap_Online
-        frm_dnnlhe.ShowDialog()
+        Using frm_dnnlhe As New Dang_Nhap_Online
+            frm_dnnlhe.ShowDialog()
+        End Using
     End Sub
 
     Private Sub tsb_DangXuat_Click(sender As Object, e As EventArgs) Handles tsb_DangXuat.Click
@@ -225,23 +228,27 @@ Public Class Dang_ky_online
     End Sub
 
     Private Sub tsb_Doi_Mat_Khau_Click(sender As Object, e As EventArgs) Handles tsb_Doi_Mat_Khau.Click
-        Dim frm As New Doi_Mat_Khau
-        frm.ShowDialog()
+        Using frm As New Doi_Mat_Khau
+            frm.ShowDialog()
+        End Using
     End Sub
 
     Private Sub ToolStripLabel3_Click(sender As Object, e As EventArgs) Handles ToolStripLabel3.Click
-        Dim frm As New Doi_Mat_Khau
-        frm.ShowDialog()
+        Using frm As New Doi_Mat_Khau
+            frm.ShowDialog()
+        End Using
     End Sub
 
     Private Sub ToolStripButton1_Click(sender As Object, e As EventArgs) Handles ToolStripButton1.Click
-        Dim frm As New Lay_Lai_mat_khau
-        frm.ShowDialog()
+        Using frm As New Lay_Lai_mat_khau
+            frm.ShowDialog()
+        End Using
     End Sub
 
     Private Sub ToolStripLabel4_Click(sender As Object, e As EventArgs) Handles ToolStripLabel4.Click
-        Dim frm As New Lay_Lai_mat_khau
-        frm.ShowDialog()
+        Using frm As New Lay_Lai_mat_khau
+            frm.ShowDialog()
+        End Using
     End Sub
 
 End Class

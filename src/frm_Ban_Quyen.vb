@@ -70,22 +70,24 @@ Public Class frm_Ban_Quyen
 
     Private Sub ToolStripLabel1_Click(sender As Object, e As EventArgs) Handles ToolStripLabel1.Click
         If IsConnectedToInternet() Then
-            Dim dang_ky As New Dang_Nhap_Online()
-            dang_ky.ShowDialog()
-            If dang_ky.LoginSuccessed Then
-                frm_Ban_Quyen_Load(Nothing, Nothing)
-            End If
+            Using dang_ky As New Dang_Nhap_Online()
+                dang_ky.ShowDialog()
+                If dang_ky.LoginSuccessed Then
+                    frm_Ban_Quyen_Load(Nothing, Nothing)
+                End If
+            End Using
         Else
             MsgBox("Để dùng thử sxCAD yêu cầu phải có kết nối Internet.", vbExclamation + vbOKOnly, "Thông báo!")
         End If
     End Sub
     Private Sub tsb_DangNhap_Click(sender As Object, e As EventArgs) Handles tsb_DangNhap.Click
         If IsConnectedToInternet() Then
-            Dim dang_ky As New Dang_Nhap_Online()
-            dang_ky.ShowDialog()
-            If dang_ky.LoginSuccessed Then
-                frm_Ban_Quyen_Load(Nothing, Nothing)
-            End If
+            Using dang_ky As New Dang_Nhap_Online()
+                dang_ky.ShowDialog()
+                If dang_ky.LoginSuccessed Then
+                    frm_Ban_Quyen_Load(Nothing, Nothing)
+                End If
+            End Using
         Else
             MsgBox("Để dùng thử sxCAD yêu cầu phải có kết nối Internet.", vbExclamation + vbOKOnly, "Thông báo!")
         End If
@@ -235,19 +237,23 @@ Public Class frm_Ban_Quyen
         Return False
     End Function
     Private Sub ToolStripLabel4_Click(sender As Object, e As EventArgs) Handles ToolStripLabel4.Click
-        Dim doimk As New Lay_Lai_mat_khau()
-        doimk.ShowDialog()
+        Using doimk As New Lay_Lai_mat_khau()
+            doimk.ShowDialog()
+        End Using
     End Sub
     Private Sub ToolStripButton1_Click(sender As Object, e As EventArgs) Handles ToolStripButton1.Click
-        Dim doimk As New Lay_Lai_mat_khau()
-        doimk.ShowDialog()
+        Using doimk As New Lay_Lai_mat_khau()
+            doimk.ShowDialog()
+        End Using
     End Sub
     Private Sub tsb_DoiMK_Click(sender As Object, e As EventArgs) Handles tsb_DoiMK.Click
-        Dim doimk As New Doi_Mat_Khau()
-        doimk.ShowDialog()
+        Using doimk As New Doi_Mat_Khau()
+            doimk.ShowDialog()
+        End Using
     End Sub
     Private Sub ToolStripLabel3_Click(sender As Object, e As EventArgs) Handles ToolStripLabel3.Click
-        Dim doimk As New Doi_Mat_Khau()
-        doimk.ShowDialog()
+        Using doimk As New Doi_Mat_Khau()
+            doimk.ShowDialog()
+        End Using
     End Sub
 End Class
