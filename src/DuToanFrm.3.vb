@@ -103,6 +103,7 @@ Partial Public Class DuToanFrm
         cl_DM_NC_MH.DataSource = DGT.Where(Function(x) x.LoaiDinhMuc = LoaiDinhMuc.NC).Select(Function(x) x.MaHieu).ToList
         cl_DM_M_MH.DataSource = DGT.Where(Function(x) x.LoaiDinhMuc = LoaiDinhMuc.M).Select(Function(x) x.MaHieu).ToList
         DMS = TaiFileDinhMuc.TaiFile(Nothing)
+        dgvDMS.DataSource = DMS
 
         ' Quantities come from ExternalDKL when it has items, otherwise from KLS matched against
         ' DMS, otherwise from demo data.
@@ -111,8 +112,6 @@ Partial Public Class DuToanFrm
         Else
             DKL = If(KLS IsNot Nothing AndAlso KLS.Count <> 0, TaiFileDinhMuc.TaiFileKhoiLuong(DMS, KLS), TaiFileDinhMuc.TaiFileKhoiLuongDemo(DMS))
         End If
-        ' The norms are shown once DKL matches them, since selecting a norm reads DKL by its index.
-        dgvDMS.DataSource = DMS
         dgvKhoiLuong.DataSource = DKL
 
         ' Runs last because it needs DGT, DMS and DKL already loaded.
@@ -120,10 +119,8 @@ Partial Public Class DuToanFrm
     End Sub
     Private Sub dgvDMS_SelectionChanged(sender As Object, e As EventArgs) Handles dgvDMS.SelectionChanged
         Dim dm As DinhMuc = TryCast(dgvDMS.CurrentRow.DataBoundItem, DinhMuc)
-        ' DKL is read by the same index as DMS, so both lists must keep the same order and length.
         Dim index As Integer = DMS.IndexOf(dm)
         If dm IsNot Nothing AndAlso index > -1 Then
-            Dim dk As DinhMuc = DKL(index)
             gbThong_tin_MH.Text = dm.MaHieu & " - " & dm.TenCongViec & ": " & dm.DonGia.ToString("#,000#") & " vnđ / " & dm.DonVi
             If dm.VLNCM IsNot Nothing Then
                 ' Sorts by the number after the first character, so "V2" comes before "V10". The

@@ -89,6 +89,10 @@ Partial Class DuToanFrm
         Me.tPMay = New TabPage("Máy thi công")
         Me.TabPage2 = New TabPage("Chi phí khác")
         Me.tbMain.TabPages.AddRange({Me.TabPage1, Me.tPDinhMuc, Me.tPGiaThang, Me.tPDongia, Me.tPVatLieu, Me.tPNhanCong, Me.tPMay, Me.TabPage2})
+        'The pages get the size the layout below is drawn for before their controls are anchored.
+        For Each p As TabPage In Me.tbMain.TabPages
+            p.Size = New Size(1185, 640)
+        Next
         Me.Progress = New ToolStripProgressBar With {.Visible = False}
         Me.Status = New ToolStripStatusLabel With {.Visible = False}
         Me.StatusStrip1 = New StatusStrip()

@@ -225,7 +225,7 @@ Module ExportVLNCMCPKs
 
         ws.Calculate()
 
-        ws.Cells(CurrentRow + 1, 1).Value2 = "=IF(ROUND(" & ws.Cells(CurrentRow, 7).Address & ",0)=ROUND(" & ws.Cells(CurrentRow, 7).Value2 & ",0),""Bằng chữ: " & NumberToText(ws.Cells(CurrentRow, 7).Value2, True) & """,""Bằng  chữ: .../."")"
+        ws.Cells(CurrentRow + 1, 1).Value2 = "=IF(ROUND(" & ws.Cells(CurrentRow, 9).Address & ",0)=ROUND(" & ws.Cells(CurrentRow, 9).Value2 & ",0),""Bằng chữ: " & NumberToText(ws.Cells(CurrentRow, 9).Value2, True) & """,""Bằng  chữ: .../."")"
         ws.Range(ws.Cells(6, 1), ws.Cells(CurrentRow - 1, 9)).Font.Bold = False
         ws.Range(ws.Cells(6, 1), ws.Cells(CurrentRow, 9)).VerticalAlignment = XlVAlign.xlVAlignTop
 
