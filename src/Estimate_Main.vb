@@ -8,8 +8,8 @@ Imports Excel = Microsoft.Office.Interop.Excel
 Public Class Estimate_Main
 
     ''' <summary>
-    ''' The take-off by norm, in the norms' order and length: each norm's KhoiLuong, HangMuc and
-    ''' DienGiai. Nothing until chi_tiet_khoi_luong has run.
+    ''' The take-off by norm, in the shipped norms' order and length: each norm's KhoiLuong, HangMuc
+    ''' and DienGiai. Nothing until chi_tiet_khoi_luong has run.
     ''' </summary>
     Public DKL As List(Of DinhMuc)
     Private _aiChat As FrmAIChat
@@ -121,8 +121,9 @@ Public Class Estimate_Main
         ' The roof: sê nô round the perimeter, the sloped area (code 8) and a gable wall at each end.
         SYS_LIST_MAI = New List(Of mai) From {New mai("Mái", chuVi, Tinh_lv(8, Liv_X, Liv_Y, Liv_H), 0, 2 * info.Ly_san)}
         SYS_LIST_NOITHAT = New List(Of noithat) From {New noithat("Nội thất", Tinh_Cua(S_san, soTang, loai), Tu_bep(loai), Tu_ao(soTang, loai), Tu_lavabo(soTang, loai))}
-        ' Services run round every storey and over every floor, with a set per bathroom.
-        SYS_LIST_CODIEN = New List(Of codien) From {New codien("Cơ điện", chuVi * soTang, S_san * soTang, 0, so_phong_wc(soTang, loai).ToString)}
+        ' Services' builder's work: a drain and cable trench round the building, the bathrooms' sunken
+        ' floors that take the pipes and a services shaft the building's height.
+        SYS_LIST_CODIEN = New List(Of codien) From {New codien("Cơ điện", chuVi, Tinh_so_phong_wc(soTang, loai) * Tinh_S_latwc_san(1, loai), 0, (soTang * caoTang).ToString)}
     End Sub
 
     ''' <summary>The unit price of each norm, from Data.esp's Gia sheet in the chosen region's column.</summary>
@@ -177,11 +178,12 @@ Public Class Estimate_Main
     End Sub
 
     ''' <summary>
-    ''' The quantity take-off: every component's quantities written into Data123 by norm, with
-    ''' their formulas as the explanation, and DKL filled in the norms' order.
+    ''' The quantity take-off: every component's quantities written into Data123 (unless hienThi is
+    ''' False) by norm, with their formulas as the explanation, and DKL filled in the shipped norms'
+    ''' order, so that each output keeps its norm whatever norms the user adds or removes.
     ''' </summary>
-    Public Sub chi_tiet_khoi_luong()
-        Dim dms As List(Of DinhMuc) = TaiFileDinhMuc.TaiFile()
+    Public Sub chi_tiet_khoi_luong(Optional hienThi As Boolean = True)
+        Dim dms As List(Of DinhMuc) = TaiFileDinhMuc.TaiFile(goc:=True)
         _MaHieu_dt = dms.Select(Function(x) x.MaHieu).ToList
         _NoiDung_dt = dms.Select(Function(x) x.TenCongViec).ToList
         _DonVi_dt = dms.Select(Function(x) x.DonVi).ToList
@@ -196,7 +198,7 @@ Public Class Estimate_Main
         TaoCauKienCongTrinh()
 
         ' One part of the table per kind of component and one row per output, under the norm
-        ' index that the norms' file gives it.
+        ' index that the shipped norms give it.
         Phan(SYS_LIST_MONG_DON, "MÓNG ĐƠN", Sub(x) x.KL_MD(loaiThep, trongLuong, hamLuong),
              Sub(ds, hm)
                  Ghi(ds, 0, hm, Function(x) x.dao_dat_may_md, Function(x) x.dao_dat_may_mds)
@@ -378,7 +380,26 @@ Public Class Estimate_Main
              End Sub)
 
         DKL = _kl
-        HienThiBang(_strs)
+        GhiTongHopVLNCM()
+        If hienThi Then HienThiBang(_strs)
+    End Sub
+
+    ''' <summary>
+    ''' Each resource's quantity over the take-off (the norm's quantity × DM × HeSo, summed over the
+    ''' norms) into column F of Data.esp's summary sheet, on the row whose column B holds its code.
+    ''' </summary>
+    Private Sub GhiTongHopVLNCM()
+        If Not IO.File.Exists(excelFilePath) Then Return
+        Dim tong = DKL.SelectMany(Function(d) d.VLNCM.Select(Function(r) (r.MaHieu, d.KhoiLuong * r.DM * r.HeSo))).ToLookup(Function(x) x.MaHieu, Function(x) x.Item2)
+        Dim app As New Excel.Application
+        Dim wb As Excel.Workbook = app.Workbooks.Open(excelFilePath)
+        Dim ws As Excel.Worksheet = wb.Sheets("Out_KL_VL_NC_M")
+        For dong = 6 To 57
+            Dim ma As String = CStr(ws.Cells(dong, 2).Value)
+            If ma <> "" Then ws.Cells(dong, 6).Value = tong(ma).Sum()
+        Next
+        wb.Close(True)
+        app.Quit()
     End Sub
 
     ''' <summary>Shows the rows under the header row and their total beside the table.</summary>
@@ -387,12 +408,18 @@ Public Class Estimate_Main
         For Each row In strs.Skip(1)
             Data123.Rows.Add(row.ToArray)
         Next
-        lbl_tong_cong.Text = "Tổng cộng: " & TinhTongCong(strs).ToString("#,##0") & " đồng"
+        HienThiTongCong()
+    End Sub
+
+    ''' <summary>The total of the amounts in the table shown, beside the table.</summary>
+    Private Sub HienThiTongCong()
+        Dim bang = Data123.Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells.Cast(Of DataGridViewCell).Select(Function(c) CStr(c.Value)).ToList)
+        lbl_tong_cong.Text = "Tổng cộng: " & TinhTongCong(bang.Prepend(Nothing).ToList).ToString("#,##0") & " đồng"
     End Sub
 
     ''' <summary>Adds a norm as a row of the table, and to DKL, with a quantity of 1.</summary>
     Private Sub ChenDinhMuc(dm As DinhMuc, donGia As Double)
-        If DKL Is Nothing Then DKL = KhoiLuongTrong(TaiFileDinhMuc.TaiFile())
+        If DKL Is Nothing Then DKL = KhoiLuongTrong(TaiFileDinhMuc.TaiFile(goc:=True))
         Dim d = DKL.FirstOrDefault(Function(x) x.MaHieu = dm.MaHieu AndAlso x.TenCongViec = dm.TenCongViec)
         If d Is Nothing Then
             d = dm.Clone
@@ -402,6 +429,7 @@ Public Class Estimate_Main
         End If
         d.KhoiLuong += 1
         Data123.Rows.Add(dm.MaHieu, dm.TenCongViec, dm.DonVi, "1", donGia.ToString("#,###"), donGia.ToString("#,###"))
+        HienThiTongCong()
     End Sub
 #End Region
 
@@ -414,6 +442,9 @@ Public Class Estimate_Main
 
     Private Sub mnuMo_Click(sender As Object, e As EventArgs) Handles mnuMo.Click
         Open_est(Me)
+        ' The estimate window prices the opened project's take-off; the table stays as it was saved.
+        chi_tiet_khoi_luong(False)
+        HienThiTongCong()
     End Sub
 
     Private Sub mnuLuu_Click(sender As Object, e As EventArgs) Handles mnuLuu.Click
@@ -475,11 +506,6 @@ Public Class Estimate_Main
                     TaiFileDinhMuc.SaveFileDM(dms)
                 End If
             End If
-            ' Deleting, adding or resetting norms changes the norms' order, so the take-off is
-            ' worked out again against the norms as they now are.
-            If frm.DeletedMaHieu IsNot Nothing OrElse frm.ResetRequested OrElse (ketQua = DialogResult.OK AndAlso Not frm.InsertToTable) Then
-                chi_tiet_khoi_luong()
-            End If
         End Using
     End Sub
 
@@ -521,6 +547,7 @@ Public Class Estimate_Main
 
     Private Sub mnuNhapExcel_Click(sender As Object, e As EventArgs) Handles mnuNhapExcel.Click
         nhap_excel_test(Data123)
+        HienThiTongCong()
     End Sub
 
     Private Sub mnuXuatPdf_Click(sender As Object, e As EventArgs) Handles mnuXuatPdf.Click
@@ -557,7 +584,7 @@ Public Class Estimate_Main
     End Sub
 
     Private Sub mnuLink_Click(sender As Object, e As EventArgs) Handles mnuWeb.Click, mnuYoutube.Click, mnuFacebook.Click, mnuZalo.Click
-        Process.Start(CStr(CType(sender, ToolStripItem).Tag))
+        Process.Start("explorer", CStr(CType(sender, ToolStripItem).Tag))
     End Sub
 #End Region
 End Class

@@ -20,6 +20,13 @@ Public Module Files
         Return File.ReadAllLines(SampleFilePath(loai))
     End Function
 
+    ''' <summary>The lines of a data file's shipped original.</summary>
+    Public Function ReadShippedFile(loai As LoaiFile) As String()
+        Using r As New StreamReader(Assembly.GetExecutingAssembly().GetManifestResourceStream("Estimate." & loai.ToString & ".txt"))
+            Return r.ReadToEnd().Split(vbLf)
+        End Using
+    End Function
+
     ''' <summary>Puts back the shipped original of a data file (all of them for LoaiFile.All).</summary>
     Public Sub ResetSampleFile(loai As LoaiFile)
         If loai = LoaiFile.All Then

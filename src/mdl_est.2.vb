@@ -915,7 +915,6 @@ Module mdl_est
             Next
 
             ' Lưu workbook ra file đã chọn
-            xlWorkbook.Save()
             xlWorkbook.SaveAs(oPathExcel)
 
         Catch ex As Exception
@@ -1010,7 +1009,6 @@ Module mdl_est
             Next
 
             ' Lưu workbook ra file đã chọn
-            xlWorkbook.Save()
             xlWorkbook.SaveAs(oPathExcel)
 
         Catch ex As Exception
@@ -1435,7 +1433,7 @@ Module mdl_est
             If IsNumeric(txt_Cao_Cot) Then
 
                 ' Thêm tên vào ListView
-                Dim item As New ListViewItem((Liv_H.Items.Count + 1).ToString())
+                Dim item As New ListViewItem(Liv_H.Items.Count.ToString())
                 'DanX Đến trục
                 item.SubItems.Add(txt_Cao_Cot.ToString())
 

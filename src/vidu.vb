@@ -2,10 +2,14 @@ Imports System.Math
 
 Public Class vidu
     Private Sub vidu_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        ' Each load replaces the shared list with an empty one, so footings added earlier are
-        ' dropped.
-        SYS_LIST_MONG_DON = New List(Of Mong_Don)()
+        ' The main window starts and renews the shared list (New, Open); each load shows the
+        ' footings it holds.
+        HienThiDanhSach_MD()
 
+    End Sub
+
+    Private Sub btn_default_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btn_default.Click
+        Me.Close()
     End Sub
 
     Private Sub btn_them_md_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btn_them_md.Click

@@ -1,11 +1,11 @@
 Namespace DuToan
 Module TaiFileDinhMuc
-    Public Function TaiFile(Optional path As String = Nothing) As List(Of DinhMuc)
+    Public Function TaiFile(Optional path As String = Nothing, Optional goc As Boolean = False) As List(Of DinhMuc)
         Dim dm As New List(Of DinhMuc)
 
         ' Each line with a non-empty first field starts a parent item. The lines after it, up to
-        ' the next such line, are its components.
-        Dim lines() = ReadSampleFile(LoaiFile.DinhMuc)
+        ' the next such line, are its components. goc reads the norms the program ships.
+        Dim lines() = If(goc, ReadShippedFile(LoaiFile.DinhMuc), ReadSampleFile(LoaiFile.DinhMuc))
         For i As Integer = 0 To lines.Length - 1
             Dim line() = lines(i).Split(vbTab)
 
