@@ -123,6 +123,43 @@ Public Class AccountTests
         Assert.True(f.LoginSuccessed)
         Assert.Equal(_email, Global.Estimate.My.MySettings.Default.username)
         Assert.Equal(_email & "|" & md5("matkhau1"), File.ReadAllText(Path_File_Store))
+        ' Under Mono, user settings given in the program's own config are read back empty at each start.
+        Assert.Null(Configuration.ConfigurationManager.OpenExeConfiguration(GetType(Estimate_Main).Assembly.Location).GetSection("userSettings/Estimate.My.MySettings"))
+    End Sub
+
+    <Fact>
+    Sub SignOutFromTheSignUpWindowEndsAPlainSignIn()
+        Register()
+        File.Delete(Path_File_Store)
+        Constants.username = Nothing
+        Dim f As New Dang_Nhap_Online
+        f.Show()
+        f.txtEmail.Text = _email
+        f.txtPassword.Text = "matkhau1"
+        Drive(Sub() Press(f.btn_dang_nhap), Reply(DialogResult.OK))
+        Dim signUp As New Dang_ky_online
+        signUp.Show()
+        Drive(Sub() Press(signUp.tsb_DangXuat), Reply(DialogResult.Yes))
+        Assert.False(File.Exists(Path_File_Store))
+        Assert.Equal("404", APIHelper.SendPostRequest(Of ResponsedData)("/checkAccLoginCurrentPC", New With {.username = _email, .macaddress = AESHelper.GetAllMacAddresses()}).message)
+    End Sub
+
+    <Fact>
+    Sub AccountDialogsAreDisposedWhenTheyClose()
+        Dim signUp As New Dang_ky_online
+        signUp.Show()
+        Dim licence As New frm_Ban_Quyen
+        licence.Show()
+        ' A dialog left for Mono's finalizer to dispose fails there and ends the program.
+        Dim dialogs As New List(Of Form)
+        For Each item In {signUp.tsb_DangNhap, signUp.tsb_Doi_Mat_Khau, signUp.ToolStripButton1, licence.tsb_DangNhap, licence.tsb_DoiMK, licence.ToolStripButton1}
+            Drive(Sub() Press(item),
+                  Sub(d)
+                      dialogs.Add(d)
+                      d.Close()
+                  End Sub)
+        Next
+        Assert.All(dialogs.Where(Function(d) d.GetType().Assembly Is GetType(Dang_ky_online).Assembly), Sub(d) Assert.True(d.IsDisposed, d.Name))
     End Sub
 
     <Fact>

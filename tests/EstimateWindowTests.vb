@@ -91,6 +91,41 @@ Public Class EstimateWindowTests
     End Sub
 
     <Fact>
+    Sub EveryGridAndTotalIsInsideItsTab()
+        Dim frm = OpenEstimate()
+        For Each page As TabPage In frm.tbMain.TabPages
+            frm.tbMain.SelectedTab = page
+            Application.DoEvents()
+            Assert.All(page.Controls.Cast(Of Control), Sub(c) Assert.True(page.ClientRectangle.Contains(c.Bounds), page.Text & ": " & c.Text & " " & c.Bounds.ToString))
+        Next
+        frm.Close()
+    End Sub
+
+    <Fact>
+    Sub TakeOffKeepsItsNormsWhateverNormsAreAddedOrRemoved()
+        Dim main = MainWindowTests.TownHouseTakeOff()
+        Dim table = Function() main.Data123.Rows.Cast(Of DataGridViewRow).Select(Function(r) String.Join("|", r.Cells.Cast(Of DataGridViewCell).Select(Function(c) c.Value))).ToList
+        Dim before = table()
+        Dim total = main.lbl_tong_cong.Text
+        Press(main.mnuDuToan)
+        Dim frm = Application.OpenForms.OfType(Of DuToanFrm).Single()
+        Dim dgvDMS = Member(Of DataGridView)(frm, "dgvDMS")
+        ' A copy of the last norm, past the end of the take-off, one of a norm in the middle, and a shipped norm removed.
+        dgvDMS.CurrentCell = dgvDMS.Rows(dgvDMS.Rows.Count - 1).Cells(0)
+        Press(frm.bAddDM)
+        dgvDMS.CurrentCell = dgvDMS.Rows(50).Cells(0)
+        Press(frm.bAddDM)
+        dgvDMS.CurrentCell = dgvDMS.Rows(10).Cells(0)
+        Drive(Sub() Press(frm.bRemoveDM), Reply(DialogResult.Yes))
+        Press(Member(Of Button)(frm, "bSaveDM"))
+        frm.Close()
+        Press(main.btn_tinh)
+        Assert.Equal(before, table())
+        Assert.Equal(total, main.lbl_tong_cong.Text)
+        main.Close()
+    End Sub
+
+    <Fact>
     Sub NormsAreAddedRemovedSavedAndReset()
         Dim frm = OpenEstimate()
         Dim dgvDMS = Member(Of DataGridView)(frm, "dgvDMS")

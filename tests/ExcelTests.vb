@@ -61,6 +61,10 @@ Public Class ExcelTests
         Dim summary As Excel.Worksheet = wb.Sheets("6.Tổng hợp chi phí")
         Assert.Equal(dkl.Sum(Function(x) x.ThanhTien), CDbl(summary.Cells(10, 4).Value), 0)
         Assert.Equal("Bằng chữ: " & NumberToText(summary.Cells(10, 4).Value, True), summary.Cells(11, 1).Value)
+        ' The cost sheet's total, in its last column, in words.
+        Dim byCost As Excel.Worksheet = wb.Sheets("Giá theo chi phí")
+        Dim total = 6 + dkl.Where(Function(x) x.KhoiLuong > 0.00001).Count
+        Assert.Equal("Bằng chữ: " & NumberToText(byCost.Cells(total, 9).Value, True), byCost.Cells(total + 1, 1).Value)
         Dim labour As Excel.Worksheet = wb.Sheets("3.Tổng hợp nhân công")
         Assert.Equal("NC", labour.Cells(6, 2).Value)
         Assert.Equal(CDbl(labour.Cells(6, 5).Value) * 320000, CDbl(labour.Cells(6, 7).Value), 2)
@@ -87,7 +91,10 @@ Public Class ExcelTests
     End Sub
 
     <Fact>
-    Sub PricesAndRatesSavedInTheImportWindowShowInTheExports()
+    Sub PricesAndRatesSavedInTheImportWindowPriceTheTakeOffAndShowInTheExports()
+        Dim main = MainWindowTests.TownHouseTakeOff()
+        Dim concrete = Function() Double.Parse(CStr(main.Data123.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells(0).Value) = "AF.12213").Cells(4).Value).Replace(",", ""))
+        Dim before = concrete()
         Drive(Sub() Global.Estimate.My.MyProject.Forms.Import_VL_NC_VAT.ShowDialog(),
               Use(Of Import_VL_NC_VAT)(Sub(f)
                                           Assert.Equal("Xi măng PCB40", f.DataVL.Rows(1).Cells(1).Value)
@@ -99,30 +106,29 @@ Public Class ExcelTests
         Dim inputs As Excel.Worksheet = Open(excelFilePath).Sheets("In_VL_NC")
         Assert.Equal(2000.0, inputs.Cells(6, 5).Value)
         Assert.Equal(0.07, CDbl(inputs.Cells(30, 5).Value), 6)
-        ' The summary's cement row links to the price and works out its amount again.
-        Drive(Sub() Global.Estimate.My.MyProject.Forms.Export_VL.ShowDialog(),
-              Use(Of Export_VL)(Sub(f)
-                                   Dim cement = Grid(f.EX_DataVL)(1)
-                                   Assert.Equal(2000.0, cement(3))
-                                   Assert.Equal(2000.0 * CDbl(cement(4)), CDbl(cement(5)), 2)
-                               End Sub))
+        ' The column concrete's 425.4 kg of cement at 350 more a kg.
+        Press(main.btn_tinh)
+        Assert.Equal(before + 425.4 * 350, concrete())
         Drive(Sub() Global.Estimate.My.MyProject.Forms.Export_Khac.ShowDialog(),
               Use(Of Export_Khac)(Sub(f) Assert.Equal(0.07, CDbl(Grid(f.EX_DataVL)(1)(3)), 6)))
+        main.Close()
     End Sub
 
     <Fact>
-    Sub SummaryWindowsShowTheirRowsAndTotals()
-        Dim sheet As Excel.Worksheet = Open(excelFilePath).Sheets("Out_KL_VL_NC_M")
-        Dim check = Sub(f As Form, firstRow As Integer, totalRow As Integer)
-                        Dim rows = Grid(Member(Of DataGridView)(f, "EX_DataVL"))
-                        Assert.Equal(totalRow - firstRow, rows.Count)
-                        Assert.Equal(sheet.Cells(firstRow + 1, 3).Value, rows(1)(1))
-                        Assert.Contains(CDec(sheet.Cells(totalRow, 7).Value).ToString("#,###"), Member(Of TextBox)(f, "txt_tong_vl_cong_trinh").Text)
-                    End Sub
-        Drive(Sub() Global.Estimate.My.MyProject.Forms.Export_VL.ShowDialog(), Use(Of Export_VL)(Sub(f) check(f, 5, 40)))
-        Drive(Sub() Global.Estimate.My.MyProject.Forms.Export_NC.ShowDialog(), Use(Of Export_NC)(Sub(f) check(f, 41, 43)))
-        Drive(Sub() Global.Estimate.My.MyProject.Forms.Export_M.ShowDialog(), Use(Of Export_M)(Sub(f) check(f, 44, 58)))
-        Drive(Sub() Global.Estimate.My.MyProject.Forms.Export_Khac.ShowDialog(), Use(Of Export_Khac)(Sub(f) check(f, 59, 63)))
+    Sub SummaryWindowsShowTheTakeOffsResources()
+        Dim main = MainWindowTests.TownHouseTakeOff()
+        ' Over the take-off, each norm's quantity × the resource's DM × HeSo.
+        Dim need = Function(code As String) main.DKL.Sum(Function(d) d.KhoiLuong * d.VLNCM.Where(Function(r) r.MaHieu = code).Sum(Function(r) r.DM * r.HeSo))
+        Drive(Sub() Global.Estimate.My.MyProject.Forms.Export_VL.ShowDialog(),
+              Use(Of Export_VL)(Sub(f)
+                                   Dim cement = Grid(f.EX_DataVL)(1)
+                                   Assert.Equal("Xi măng PCB40", cement(1))
+                                   Assert.Equal(need("V001"), CDbl(cement(4)), 3)
+                                   Assert.Equal(CDbl(cement(3)) * CDbl(cement(4)), CDbl(cement(5)), 2)
+                               End Sub))
+        Drive(Sub() Global.Estimate.My.MyProject.Forms.Export_NC.ShowDialog(),
+              Use(Of Export_NC)(Sub(f) Assert.Equal(need("NC"), CDbl(Grid(Member(Of DataGridView)(f, "EX_DataVL"))(1)(4)), 3)))
+        main.Close()
     End Sub
 
     <Fact>
@@ -171,11 +177,14 @@ Public Class ExcelTests
     Sub TableGoesToExcelAndComesBack()
         Dim main = MainWindowTests.TownHouseTakeOff()
         Dim table = Grid(main.Data123)
+        Dim total = main.lbl_tong_cong.Text
         Dim file = Path.Combine(_shown, "bang.xlsx")
         Drive(Sub() Press(main.mnuXuatExcelFile), ChooseFile(file))
         main.Data123.Rows.Clear()
+        main.lbl_tong_cong.Text = ""
         Drive(Sub() Press(main.mnuNhapExcel), ChooseFile(file))
         Assert.Equal(table.Select(Function(r) CStr(r(1))), Grid(main.Data123).Select(Function(r) CStr(r(1))))
+        Assert.Equal(total, main.lbl_tong_cong.Text)
         ' A new workbook that Excel shows.
         Press(main.mnuXuatExcel)
         Assert.Equal(table(0)(1), Open(Path.Combine(_shown, "Book1.xlsx")).Sheets(1).Cells(1, 2).Value)
@@ -186,12 +195,15 @@ Public Class ExcelTests
     Sub TableGoesIntoTheSampleWorkbook()
         Dim main = MainWindowTests.TownHouseTakeOff()
         Dim first = CStr(main.Data123.Rows(0).Cells(1).Value)
+        Dim template = File.ReadAllBytes(excelFilePath_Full)
         Dim copy = Path.Combine(_shown, "mau.xlsx")
         Drive(Sub() Press(main.mnuXuatMau), ChooseFile(copy))
         Assert.Equal(first, Open(copy).Sheets(2).Cells(4, 2).Value)
         Dim inserted = Path.Combine(_shown, "mau chen.xlsx")
         Drive(Sub() Press(main.mnuXuatMauChen), ChooseFile(inserted))
         Assert.Equal(first, Open(inserted).Sheets(2).Cells(4, 2).Value)
+        ' Only saving into the template changes it.
+        Assert.Equal(template, File.ReadAllBytes(excelFilePath_Full))
         Press(main.mnuLuuVaoMau)
         Assert.Equal(first, Open(excelFilePath_Full).Sheets(2).Cells(4, 2).Value)
         main.Close()

@@ -36,9 +36,11 @@ Public Class MainWindowTests
     End Sub
 
     <Fact>
-    Sub HelpMenuOpensTheAuthorWindow()
+    Sub HelpMenuOpensTheAuthorWindowAndTheLinks()
         Dim main = OpenMainWindow()
         Drive(Sub() Press(main.mnuTacGia), Use(Of frm_tacgia)(Sub(f) Assert.True(f.Visible)))
+        ' A link goes to explorer, as files do, which opens it.
+        Press(main.mnuWeb)
         main.Close()
     End Sub
 
@@ -70,21 +72,78 @@ Public Class MainWindowTests
     End Sub
 
     <Fact>
-    Sub ProjectSavedAndReopenedGivesTheSameInputsComponentsAndTable()
+    Sub StoreyAddedAfterTheAxesIsNumberedAndCounted()
+        Dim main = OpenMainWindow()
+        main.txt_so_tang.Text = "3"
+        Press(main.btn_tao_truc)
+        Press(main.btn_them_tang)
+        ' The ground is storey 0, so the one added over three storeys is the fourth.
+        Assert.Equal("4", main.Liv_H.Items(4).Text)
+        Press(main.btn_tinh)
+        Assert.Equal(4, SYS_LIST_SAN.Single().Soluong_san)
+        main.Close()
+    End Sub
+
+    <Fact>
+    Sub FootingsWindowShowsAndKeepsItsFootingsWhenOpenedAgain()
+        Dim main = OpenMainWindow()
+        Press(main.btn_tao_truc)
+        Drive(Sub() Press(main.mnuMongDon),
+              Sub(f)
+                  Dim v = DirectCast(f, vidu)
+                  Press(v.btn_them_md)
+                  Press(v.btn_them_md)
+                  Press(v.btn_default)
+              End Sub)
+        Drive(Sub() Press(main.mnuMongDon), Use(Of vidu)(Sub(v) Assert.Equal(2, v.lib_MD.Items.Count)))
+        Press(main.btn_tinh)
+        ' Two footings M1 of the town house's take-off.
+        Assert.Equal(2 * 79.632, main.DKL(0).KhoiLuong, 3)
+        main.Close()
+    End Sub
+
+    <Fact>
+    Sub ServicesPartFitsTheBuildingAndItsTotal()
+        Dim main = OpenMainWindow()
+        main.cbo_loai_cong_trinh.Text = "Biệt thự"
+        main.txt_dai_X.Text = "12000"
+        main.txt_dai_Y.Text = "18000"
+        main.txt_so_tang.Text = "3"
+        Press(main.btn_tao_truc)
+        Press(main.btn_tinh)
+        Dim services = main.DKL.Skip(109).ToList
+        Assert.All(services, Sub(x) Assert.Contains(x.DonVi, {"m2", "m3"}))
+        ' A trench round the 12.22 × 18.22 m building, 7 bathrooms of 5.4 m² and a shaft 3 × 3.9 m high.
+        Assert.Equal(2 * (12.22 + 18.22) * 0.22 * 0.9, services(0).KhoiLuong, 3)
+        Assert.Equal(7 * 5.4, services(2).KhoiLuong, 3)
+        Assert.Equal(3 * 3.9 * 1.2 * 0.22, services(3).KhoiLuong, 3)
+        Dim amounts = main.Data123.Rows.Cast(Of DataGridViewRow).Select(Function(r) If(CStr(r.Cells(5).Value) = "", 0, Double.Parse(CStr(r.Cells(5).Value).Replace(",", "")))).ToList
+        Dim start = main.Data123.Rows.Cast(Of DataGridViewRow).ToList.FindIndex(Function(r) CStr(r.Cells(1).Value) = "CƠ ĐIỆN")
+        Assert.True(amounts.Skip(start).Sum() < amounts.Sum() / 10)
+        main.Close()
+    End Sub
+
+    <Fact>
+    Sub ProjectSavedAndReopenedGivesTheSameInputsComponentsTableTotalAndTakeOff()
         Dim main = TownHouseTakeOff()
         Dim file = Path.Combine(TempFolder(), "nha pho.est")
         Dim table = main.Data123.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells(1).Value)).ToList
+        Dim total = main.lbl_tong_cong.Text
+        Dim takeOff = main.DKL.Select(Function(x) x.KhoiLuong).ToList
         Dim footing = SYS_LIST_MONG_DON.Single().Ten_md
         Drive(Sub() Press(main.mnuLuu), ChooseFile(file), Reply(DialogResult.OK))
+        ' Another building, worked out.
         main.txt_dai_X.Text = "20000"
-        main.Liv_X.Items.Clear()
+        Press(main.btn_tao_truc)
         SYS_LIST_MONG_DON.Clear()
-        main.Data123.Rows.Clear()
+        Press(main.btn_tinh)
         Drive(Sub() Press(main.mnuMo), ChooseFile(file))
         Assert.Equal("10000", main.txt_dai_X.Text)
         Assert.Equal(3, main.Liv_X.Items.Count)
         Assert.Equal(footing, SYS_LIST_MONG_DON.Single().Ten_md)
         Assert.Equal(table, main.Data123.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells(1).Value)))
+        Assert.Equal(total, main.lbl_tong_cong.Text)
+        Assert.Equal(takeOff, main.DKL.Select(Function(x) x.KhoiLuong))
         main.Close()
     End Sub
 
@@ -103,6 +162,7 @@ Public Class MainWindowTests
     Sub ChosenNormBecomesARowOfTheTableAndOfDKL()
         Dim main = TownHouseTakeOff()
         Dim before = main.DKL(93).KhoiLuong
+        Dim total = Double.Parse(main.lbl_tong_cong.Text.Split(" "c)(2).Replace(",", ""))
         Drive(Sub() Press(main.mnuTimMaHieu),
               Use(Of FrmTimMaHieu)(Sub(f)
                                         Member(Of TextBox)(f, "txtSearch").Text = "thạch cao khung"
@@ -111,6 +171,8 @@ Public Class MainWindowTests
         Dim last = main.Data123.Rows.Cast(Of DataGridViewRow).Last()
         Assert.Equal("AK.64110", last.Cells(0).Value)
         Assert.Equal(before + 1, main.DKL(93).KhoiLuong)
+        ' The total beside the table takes the row's amount.
+        Assert.Contains((total + Double.Parse(CStr(last.Cells(5).Value).Replace(",", ""))).ToString("#,##0"), main.lbl_tong_cong.Text)
         main.Close()
     End Sub
 
