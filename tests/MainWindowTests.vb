@@ -90,10 +90,12 @@ Public Class MainWindowTests
         Press(main.btn_tao_truc)
         Drive(Sub() Press(main.mnuMongDon),
               Sub(f)
-                  Dim v = DirectCast(f, vidu)
+                  Dim v = DirectCast(f, vidu), closed = False
                   Press(v.btn_them_md)
                   Press(v.btn_them_md)
+                  AddHandler v.FormClosing, Sub() closed = True
                   Press(v.btn_default)
+                  Assert.True(closed)
               End Sub)
         Drive(Sub() Press(main.mnuMongDon), Use(Of vidu)(Sub(v) Assert.Equal(2, v.lib_MD.Items.Count)))
         Press(main.btn_tinh)
