@@ -480,7 +480,16 @@ Public Class Estimate_Main
         Dim dms = TaiFileDinhMuc.TaiFile()
         Using frm As New FrmTimMaHieu(dms)
             If frm.ShowDialog(Me) <> DialogResult.OK OrElse frm.SelectedDinhMuc Is Nothing Then Return
-            ChenDinhMuc(frm.SelectedDinhMuc, DocDonGia(dms.Count)(dms.IndexOf(frm.SelectedDinhMuc)))
+            Dim dm = frm.SelectedDinhMuc
+            ' Data.esp's Gia sheet has a row per shipped norm; a norm the user added is priced from its resources.
+            Dim goc = TaiFileDinhMuc.TaiFile(goc:=True)
+            Dim i = goc.FindIndex(Function(x) x.MaHieu = dm.MaHieu AndAlso x.TenCongViec = dm.TenCongViec)
+            If i >= 0 Then
+                ChenDinhMuc(dm, DocDonGia(goc.Count)(i))
+            Else
+                Dim dgt = TaiFileDinhMuc.TaiFileGiaThang()
+                ChenDinhMuc(dm, dm.VLNCM.Sum(Function(x) x.DM * x.HeSo * dgt.Where(Function(p) p.MaHieu = x.MaHieu).Select(Function(p) p.GiaThang).FirstOrDefault()))
+            End If
         End Using
     End Sub
 

@@ -126,6 +126,32 @@ Public Class EstimateWindowTests
     End Sub
 
     <Fact>
+    Sub SearchedNormIsPricedAsShippedOrFromItsResourcesAfterNormsAreAdded()
+        Dim main = MainWindowTests.TownHouseTakeOff()
+        Dim insert = Function(code As String)
+                         Drive(Sub() Press(main.mnuTimMaHieu),
+                               Use(Of FrmTimMaHieu)(Sub(f)
+                                                         Member(Of TextBox)(f, "txtSearch").Text = code
+                                                         Press(AllControls(f).OfType(Of Button).First(Function(b) b.Text.Contains("Chèn")))
+                                                     End Sub))
+                         Return Double.Parse(CStr(main.Data123.Rows.Cast(Of DataGridViewRow).Last().Cells(4).Value).Replace(",", ""))
+                     End Function
+        Dim shipped = insert("AK.12223")
+        Press(main.mnuDuToan)
+        Dim frm = Application.OpenForms.OfType(Of DuToanFrm).Single()
+        Member(Of DataGridView)(frm, "dgvDMS").CurrentCell = Member(Of DataGridView)(frm, "dgvDMS").Rows(0).Cells(0)
+        Press(frm.bAddDM)
+        Press(Member(Of Button)(frm, "bSaveDM"))
+        frm.Close()
+        Assert.Equal(shipped, insert("AK.12223"))
+        ' AB.25113, the copy of AB.25112, has no Gia row: Σ DM × HeSo × monthly price.
+        Dim dgt = TaiFileDinhMuc.TaiFileGiaThang()
+        Dim own = TaiFileDinhMuc.TaiFile()(1).VLNCM.Sum(Function(x) x.DM * x.HeSo * dgt.Where(Function(p) p.MaHieu = x.MaHieu).Select(Function(p) p.GiaThang).FirstOrDefault())
+        Assert.Equal(Math.Round(own), insert("AB.25113"))
+        main.Close()
+    End Sub
+
+    <Fact>
     Sub NormsAreAddedRemovedSavedAndReset()
         Dim frm = OpenEstimate()
         Dim dgvDMS = Member(Of DataGridView)(frm, "dgvDMS")
