@@ -16,9 +16,7 @@ Public Class AccountTests
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        For Each f In Application.OpenForms.Cast(Of Form).ToList
-            f.Close()
-        Next
+        CloseWindows()
         If File.Exists(Path_File_Store) Then File.Delete(Path_File_Store)
     End Sub
 
@@ -28,18 +26,23 @@ Public Class AccountTests
         Return Shown.ToList
     End Function
 
-    ''' <summary>A registered trial account for this test's e-mail address, signed in.</summary>
-    Private Sub Register(Optional password As String = "matkhau1")
+    ''' <summary>A sign-up window shown and filled in for an address, for twelve months or a trial.</summary>
+    Private Shared Function FilledSignUp(email As String, password As String, trial As Boolean) As Dang_ky_online
         Dim f As New Dang_ky_online
         f.Show()
-        f.txtEmail.Text = _email
+        f.txtEmail.Text = email
         f.txtPassword.Text = password
         f.txtPassword2.Text = password
         f.txtName.Text = "Nguyễn Văn A"
         f.txtPhone.Text = "0912345678"
         f.txtAddress.Text = "Hà Nội"
-        f.rdo12Thang.Checked = True
-        SignUp(f, Reply(DialogResult.OK), Reply(DialogResult.OK))
+        If trial Then f.rdoDungthu.Checked = True Else f.rdo12Thang.Checked = True
+        Return f
+    End Function
+
+    ''' <summary>A registered account for this test's e-mail address, signed in.</summary>
+    Private Sub Register(Optional password As String = "matkhau1")
+        SignUp(FilledSignUp(_email, password, False), Reply(DialogResult.OK), Reply(DialogResult.OK))
     End Sub
 
     ''' <summary>The messages mailed to an address so far.</summary>
@@ -81,26 +84,8 @@ Public Class AccountTests
         again.txtEmail.Text = _email
         Assert.Contains("đã tồn tại trên hệ thống", SignUp(again, Reply(DialogResult.OK)).Single())
         ' A trial on this device bars a second one.
-        Dim trial As New Dang_ky_online
-        trial.Show()
-        trial.txtEmail.Text = "trial" & _email
-        trial.txtPassword.Text = "x"
-        trial.txtPassword2.Text = "x"
-        trial.txtName.Text = "B"
-        trial.txtPhone.Text = "0912345678"
-        trial.txtAddress.Text = "Huế"
-        trial.rdoDungthu.Checked = True
-        SignUp(trial, Reply(DialogResult.OK), Reply(DialogResult.OK))
-        trial = New Dang_ky_online
-        trial.Show()
-        trial.txtEmail.Text = "trial2" & _email
-        trial.txtPassword.Text = "x"
-        trial.txtPassword2.Text = "x"
-        trial.txtName.Text = "C"
-        trial.txtPhone.Text = "0912345678"
-        trial.txtAddress.Text = "Huế"
-        trial.rdoDungthu.Checked = True
-        Assert.Contains("Thiết bị này đã đăng ký tài khoản: trial" & _email, SignUp(trial, Reply(DialogResult.OK)).Single())
+        SignUp(FilledSignUp("trial" & _email, "x", True), Reply(DialogResult.OK), Reply(DialogResult.OK))
+        Assert.Contains("Thiết bị này đã đăng ký tài khoản: trial" & _email, SignUp(FilledSignUp("trial2" & _email, "x", True), Reply(DialogResult.OK)).Single())
     End Sub
 
     <Fact>

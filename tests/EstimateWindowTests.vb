@@ -10,9 +10,7 @@ Public Class EstimateWindowTests
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        For Each f In Application.OpenForms.Cast(Of Form).ToList
-            f.Close()
-        Next
+        CloseWindows()
         Files.ResetSampleFile(LoaiFile.All)
     End Sub
 
@@ -128,14 +126,7 @@ Public Class EstimateWindowTests
     <Fact>
     Sub SearchedNormIsPricedAsShippedOrFromItsResourcesAfterNormsAreAdded()
         Dim main = MainWindowTests.TownHouseTakeOff()
-        Dim insert = Function(code As String)
-                         Drive(Sub() Press(main.mnuTimMaHieu),
-                               Use(Of FrmTimMaHieu)(Sub(f)
-                                                         Member(Of TextBox)(f, "txtSearch").Text = code
-                                                         Press(AllControls(f).OfType(Of Button).First(Function(b) b.Text.Contains("Chèn")))
-                                                     End Sub))
-                         Return Double.Parse(CStr(main.Data123.Rows.Cast(Of DataGridViewRow).Last().Cells(4).Value).Replace(",", ""))
-                     End Function
+        Dim insert = Function(code As String) Double.Parse(CStr(MainWindowTests.InsertSearchedNorm(main, code).Cells(4).Value).Replace(",", ""))
         Dim shipped = insert("AK.12223")
         Press(main.mnuDuToan)
         Dim frm = Application.OpenForms.OfType(Of DuToanFrm).Single()

@@ -20,9 +20,7 @@ Public Class ExcelTests
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        For Each f In Application.OpenForms.Cast(Of Form).ToList
-            f.Close()
-        Next
+        CloseWindows()
         Files.ResetSampleFile(LoaiFile.All)
     End Sub
 

@@ -25,6 +25,16 @@ Public Class MainWindowTests
         Return main
     End Function
 
+    ''' <summary>Finds a norm with the norm search and inserts it: the table's last row.</summary>
+    Public Shared Function InsertSearchedNorm(main As Estimate_Main, search As String) As DataGridViewRow
+        Drive(Sub() Press(main.mnuTimMaHieu),
+              Use(Of FrmTimMaHieu)(Sub(f)
+                                        Member(Of TextBox)(f, "txtSearch").Text = search
+                                        Press(AllControls(f).OfType(Of Button).First(Function(b) b.Text.Contains("Chèn")))
+                                    End Sub))
+        Return main.Data123.Rows.Cast(Of DataGridViewRow).Last()
+    End Function
+
     <Fact>
     Sub MainWindowOpensAndCloses()
         Dim main = OpenMainWindow()
@@ -165,12 +175,7 @@ Public Class MainWindowTests
         Dim main = TownHouseTakeOff()
         Dim before = main.DKL(93).KhoiLuong
         Dim total = Double.Parse(main.lbl_tong_cong.Text.Split(" "c)(2).Replace(",", ""))
-        Drive(Sub() Press(main.mnuTimMaHieu),
-              Use(Of FrmTimMaHieu)(Sub(f)
-                                        Member(Of TextBox)(f, "txtSearch").Text = "thạch cao khung"
-                                        Press(AllControls(f).OfType(Of Button).First(Function(b) b.Text.Contains("Chèn")))
-                                    End Sub))
-        Dim last = main.Data123.Rows.Cast(Of DataGridViewRow).Last()
+        Dim last = InsertSearchedNorm(main, "thạch cao khung")
         Assert.Equal("AK.64110", last.Cells(0).Value)
         Assert.Equal(before + 1, main.DKL(93).KhoiLuong)
         ' The total beside the table takes the row's amount.

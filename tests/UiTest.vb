@@ -75,6 +75,13 @@ Module UiTest
                End Sub
     End Function
 
+    ''' <summary>Closes every window a test left open.</summary>
+    Sub CloseWindows()
+        For Each f In Application.OpenForms.Cast(Of Form).ToList
+            f.Close()
+        Next
+    End Sub
+
     ''' <summary>Points the account and mail settings at the stand-ins that tests/run.sh starts on this machine.</summary>
     Sub UseStandIns()
         With Global.Estimate.My.MySettings.Default
