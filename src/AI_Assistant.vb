@@ -139,6 +139,14 @@ Public Class AI_Assistant
                             result.Append(vbTab)
                             i += 2
                             Continue While
+                        Case "r"c
+                            result.Append(vbCr)
+                            i += 2
+                            Continue While
+                        Case "u"c
+                            result.Append(ChrW(Convert.ToInt32(json.Substring(i + 2, 4), 16)))
+                            i += 6
+                            Continue While
                         Case """"c
                             result.Append(""""c)
                             i += 2

@@ -126,6 +126,8 @@ Public Class Dang_Nhap_Online
                 Dim IsSuccessed As Boolean = emailapp.SendEmail(emailapp.SENDER_EMAIL, emailapp.SENDER_PASSWORD, ToEmailAddress, Subject, Body)
                 If IsSuccessed Then
                     MessageBox.Show("Mật khẩu mới đã được gởi qua email của bạn.", "Thông báo", MessageBoxButtons.OK, MessageBoxIcon.Information)
+                Else
+                    MessageBox.Show("Mật khẩu đã được đặt lại nhưng không gửi được email. Vui lòng khôi phục mật khẩu lại.", "Thông báo", MessageBoxButtons.OK, MessageBoxIcon.Error)
                 End If
             Else
                 MessageBox.Show(CStr(resultrp.data), "Thông báo", MessageBoxButtons.OK, MessageBoxIcon.Error)

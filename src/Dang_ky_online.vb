@@ -134,6 +134,7 @@ Public Class Dang_ky_online
             End If
         End If
         RegisterAccount(email, pass, name, phone, address, description, type.ToString())
+        If Not isRegisterSuccessed Then Return
         Dim responseSession As ResponsedData = APIHelper.SendPostRequest(Of ResponsedData)("/createSession",
                                                                          New With {.username = email,
                                                                          .app_name = Constants.APP_NAME,
@@ -142,7 +143,7 @@ Public Class Dang_ky_online
 
         Dim sender_email As String = email
         Dim subject As String = "Phần mềm sxCAD gửi bạn thông tin tài khoản sử dụng Online"
-        Dim content As String = "<p> <b><span style='color: red;'>Thông tin tài khoản của bạn:</span></b> </p><p>- Địa chỉ email: " & System.Net.WebUtility.HtmlEncode(email) & "</p><p>- Mật khẩu: " & System.Net.WebUtility.HtmlEncode(pass) & "</p><p>- Họ tên: " & System.Net.WebUtility.HtmlEncode(name) & "</p><p>- Điện thoại: " & System.Net.WebUtility.HtmlEncode(phone) & "</p><p>- Địa chỉ: " & System.Net.WebUtility.HtmlEncode(address)
+        Dim content As String = "<p> <b><span style='color: red;'>Thông tin tài khoản của bạn:</span></b> </p><p>- Địa chỉ email: " & System.Net.WebUtility.HtmlEncode(email) & "</p><p>- Họ tên: " & System.Net.WebUtility.HtmlEncode(name) & "</p><p>- Điện thoại: " & System.Net.WebUtility.HtmlEncode(phone) & "</p><p>- Địa chỉ: " & System.Net.WebUtility.HtmlEncode(address)
         Dim isSendSuccess As Boolean = emailapp.SendEmail(emailapp.SENDER_EMAIL, emailapp.SENDER_PASSWORD, sender_email, subject, content)
         If isSendSuccess Then
             MsgBox("Gửi thông tin tài khoản của bạn đến Email thành công.", vbInformation, "Thông báo!")
@@ -185,7 +186,7 @@ Public Class Dang_ky_online
             Dim responseUpdate As ResponsedData = APIHelper.SendPostRequest(Of ResponsedData)("/updateSession",
                                                                              New With {.username = Constants.username,
                                                                              .app_name = Constants.APP_NAME})
-            Dim status As String = responseUpdate.data.ToString()
+            Dim status As String = CStr(responseUpdate.data)
             If status = "200" Then
                 If fileExistsStore Then
                     System.IO.File.Delete(Constants.Path_File_Store)
@@ -215,7 +216,7 @@ Public Class Dang_ky_online
             Dim responseUpdate As ResponsedData = APIHelper.SendPostRequest(Of ResponsedData)("/updateSession",
                                                                              New With {.username = Constants.username,
                                                                              .app_name = Constants.APP_NAME})
-            Dim status As String = responseUpdate.data.ToString()
+            Dim status As String = CStr(responseUpdate.data)
             If status = "200" Then
                 If fileExistsStore Then
                     System.IO.File.Delete(Constants.Path_File_Store)

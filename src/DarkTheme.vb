@@ -78,12 +78,13 @@ Public Module DarkTheme
         End Using
         Dim fg = If(selected, Color.White, TEXT_WHITE)
         ' Centres the caption both ways inside the tab rectangle.
-        Dim sf = New StringFormat With {
+        Using sf = New StringFormat With {
             .Alignment = StringAlignment.Center,
             .LineAlignment = StringAlignment.Center
         }
-        Using fgBrush = New SolidBrush(fg), f = New Font("Segoe UI", 9, If(selected, FontStyle.Bold, FontStyle.Regular))
-            e.Graphics.DrawString(page.Text, f, fgBrush, r, sf)
+            Using fgBrush = New SolidBrush(fg), f = New Font("Segoe UI", 9, If(selected, FontStyle.Bold, FontStyle.Regular))
+                e.Graphics.DrawString(page.Text, f, fgBrush, r, sf)
+            End Using
         End Using
     End Sub
 End Module

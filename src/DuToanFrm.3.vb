@@ -118,7 +118,7 @@ Partial Public Class DuToanFrm
         TinhDonGia()
     End Sub
     Private Sub dgvDMS_SelectionChanged(sender As Object, e As EventArgs) Handles dgvDMS.SelectionChanged
-        Dim dm As DinhMuc = TryCast(dgvDMS.CurrentRow.DataBoundItem, DinhMuc)
+        Dim dm As DinhMuc = TryCast(dgvDMS.CurrentRow?.DataBoundItem, DinhMuc)
         Dim index As Integer = DMS.IndexOf(dm)
         If dm IsNot Nothing AndAlso index > -1 Then
             gbThong_tin_MH.Text = dm.MaHieu & " - " & dm.TenCongViec & ": " & dm.DonGia.ToString("#,000#") & " vnđ / " & dm.DonVi

@@ -190,7 +190,7 @@ Partial Public Class DuToanFrm
     End Sub
 
     Private Sub bAddVL_Click(sender As Object, e As EventArgs) Handles bAddVL.Click
-        Dim DMDG = TryCast(dgvDMS.CurrentRow.DataBoundItem, DinhMuc)
+        Dim DMDG = TryCast(dgvDMS.CurrentRow?.DataBoundItem, DinhMuc)
         If DMDG Is Nothing Then Exit Sub
 
         Dim VL = If(dgvDMVL.CurrentRow Is Nothing, DMDG.VLNCM.LastOrDefault(Function(x) x.LoaiDinhMuc = LoaiDinhMuc.VL), TryCast(dgvDMVL.CurrentRow.DataBoundItem, DinhMuc))
@@ -214,7 +214,7 @@ Partial Public Class DuToanFrm
     End Sub
 
     Private Sub bRemoveVL_Click(sender As Object, e As EventArgs) Handles bRemoveVL.Click
-        Dim DMDG = TryCast(dgvDMS.CurrentRow.DataBoundItem, DinhMuc)
+        Dim DMDG = TryCast(dgvDMS.CurrentRow?.DataBoundItem, DinhMuc)
         If DMDG Is Nothing OrElse dgvDMVL.CurrentRow Is Nothing Then Exit Sub
 
         Dim VL = TryCast(dgvDMVL.CurrentRow.DataBoundItem, DinhMuc)
@@ -232,7 +232,7 @@ Partial Public Class DuToanFrm
     End Sub
 
     Private Sub bAddM_Click(sender As Object, e As EventArgs) Handles bAddM.Click
-        Dim DMDG = TryCast(dgvDMS.CurrentRow.DataBoundItem, DinhMuc)
+        Dim DMDG = TryCast(dgvDMS.CurrentRow?.DataBoundItem, DinhMuc)
         If DMDG Is Nothing Then Exit Sub
 
         Dim M = If(dgvDMM.CurrentRow Is Nothing, DMDG.VLNCM.LastOrDefault(Function(x) x.LoaiDinhMuc = LoaiDinhMuc.M), TryCast(dgvDMM.CurrentRow.DataBoundItem, DinhMuc))
@@ -252,7 +252,7 @@ Partial Public Class DuToanFrm
     End Sub
 
     Private Sub bRemoveM_Click(sender As Object, e As EventArgs) Handles bRemoveM.Click
-        Dim DMDG = TryCast(dgvDMS.CurrentRow.DataBoundItem, DinhMuc)
+        Dim DMDG = TryCast(dgvDMS.CurrentRow?.DataBoundItem, DinhMuc)
         If DMDG Is Nothing OrElse dgvDMM.CurrentRow Is Nothing Then Exit Sub
 
         Dim VL = TryCast(dgvDMM.CurrentRow.DataBoundItem, DinhMuc)

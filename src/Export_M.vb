@@ -56,18 +56,16 @@ Public Class Export_M
                 EX_DataVL.Rows.Add(STT, NoiDung, DonVi, dongia, KhoiLuong, ThanhTien)
             Next
             ' The total sits in column 7 of row 58, just under the block. An empty cell becomes 0,
-            ' which "#,###" prints as no digits. Text that is not a number throws into the Catch.
+            ' which "#,##0" prints as 0. Text that is not a number throws into the Catch.
             vl = xlWorkSheet.Cells(58, 7).Value
-            txt_tong_vl_cong_trinh.Text = ("Tổng chi phí Máy công trình là: " & vl.ToString("#,###") & " VNĐ")
-
-
-            ' Close Excel workbook
-            xlWorkBook.Close()
-            xlApp.Quit()
+            txt_tong_vl_cong_trinh.Text = ("Tổng chi phí Máy công trình là: " & vl.ToString("#,##0") & " VNĐ")
 
         Catch ex As Exception
             MessageBox.Show("Không thể đọc dữ liệu " + ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
         Finally
+            ' Close Excel workbook
+            If xlWorkBook IsNot Nothing Then xlWorkBook.Close()
+            If xlApp IsNot Nothing Then xlApp.Quit()
             ' Release COM objects to avoid memory leaks
             If xlWorkSheet IsNot Nothing Then ReleaseObject(xlWorkSheet)
             If xlWorkBook IsNot Nothing Then ReleaseObject(xlWorkBook)

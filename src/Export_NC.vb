@@ -56,19 +56,18 @@ Public Class Export_NC
             Next
             ' find total
             Dim tong_nhan_cong_cong_trinh As Decimal
-            ' CDec turns an empty cell into 0, which "#,###" prints as an empty string; a
-            ' non-numeric cell throws and leaves the old total text. 1234567 shows as "1,234,567"
-            ' with en-US separators.
+            ' CDec turns an empty cell into 0, which "#,##0" prints as 0; a non-numeric cell
+            ' throws and leaves the old total text. 1234567 shows as "1,234,567" with en-US
+            ' separators.
             tong_nhan_cong_cong_trinh = CDec(excelWorksheet.Cells(43, 7).Value)
-            txt_tong_vl_cong_trinh.Text = "Tổng chi phí nhân công công trình là: " & tong_nhan_cong_cong_trinh.ToString("#,###") & " VNĐ"
-            ' Close the workbook and quit the application
-
-            excelWorkbook.Close()
-            excelApp.Quit()
+            txt_tong_vl_cong_trinh.Text = "Tổng chi phí nhân công công trình là: " & tong_nhan_cong_cong_trinh.ToString("#,##0") & " VNĐ"
 
         Catch ex As Exception
             MessageBox.Show("Không thể đọc dữ liệu " & ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
         Finally
+            ' Close the workbook and quit the application
+            If excelWorkbook IsNot Nothing Then excelWorkbook.Close()
+            If excelApp IsNot Nothing Then excelApp.Quit()
             ' Released in reverse order of acquisition, each only if set, so a failure in Open or
             ' Sheets still frees what was created.
             If excelWorksheet IsNot Nothing Then ReleaseObject(excelWorksheet)

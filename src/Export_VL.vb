@@ -48,15 +48,14 @@ Public Class Export_VL
             Next
 
             ' The total sits in row 40, column 7, directly below the last row read. An empty cell
-            ' gives 0, which "#,###" renders as an empty string; a text value throws and is caught
-            ' below.
+            ' gives 0, which "#,##0" renders as 0; a text value throws and is caught below.
             Dim TTvl As Decimal = xlWorkSheet.Cells(40, 7).Value
-            txt_tong_vl_cong_trinh.Text = "Tổng chi phí vật liệu cho công trình là: " & TTvl.ToString("#,###") & " VNĐ"
-            xlWorkBook.Close()
-            excelApp.Quit()
+            txt_tong_vl_cong_trinh.Text = "Tổng chi phí vật liệu cho công trình là: " & TTvl.ToString("#,##0") & " VNĐ"
         Catch ex As Exception
             MessageBox.Show("Không thể đọc dữ liệu " & ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
         Finally
+            If xlWorkBook IsNot Nothing Then xlWorkBook.Close()
+            If excelApp IsNot Nothing Then excelApp.Quit()
             ' Release COM objects
             If xlWorkSheet IsNot Nothing Then ReleaseObject(xlWorkSheet)
             If xlWorkBook IsNot Nothing Then ReleaseObject(xlWorkBook)

@@ -81,7 +81,7 @@ Public Class FrmAIChat
         ' Places the window 10 px from the right and bottom of the working area. For example, a
         ' 1920x1040 area gives (1410, 330).
         Dim workArea As Rectangle = Screen.PrimaryScreen.WorkingArea
-        Me.Location = New Point(workArea.Width - Me.Width - 10, workArea.Height - Me.Height - 10)
+        Me.Location = New Point(workArea.Right - Me.Width - 10, workArea.Bottom - Me.Height - 10)
 
         ' === TOP BAR ===
         pnlTop = New Panel() With {

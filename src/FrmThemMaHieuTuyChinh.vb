@@ -368,6 +368,7 @@ Public Class FrmThemMaHieuTuyChinh
         selForm.Controls.Add(lb)
         selForm.Controls.Add(btn)
         selForm.ShowDialog(Me)
+        selForm.Dispose()
     End Sub
 
     Private Sub Dgv_CellValueChanged(sender As Object, e As DataGridViewCellEventArgs)

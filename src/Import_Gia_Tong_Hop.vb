@@ -42,21 +42,20 @@ Public Class Import_Gia_Tong_Hop
             DataTONG_HOP.Columns(1).DefaultCellStyle.Format = "#,###"
             DataTONG_HOP.Columns(2).DefaultCellStyle.Format = "#,###"
             DataTONG_HOP.Columns(3).DefaultCellStyle.Format = "#,###"
-            ' Sheet rows 6 to 124 (119 rows) map to grid rows 0 to 118, and the save loop relies
-            ' on that same order and count.
+            ' Sheet rows 6 to 124 (119 rows) map to grid rows 0 to 118; each row keeps its sheet
+            ' row in Tag, which the save loop writes back to whatever order the grid is sorted in.
             For row As Integer = 6 To 124
                 Dim sttValue As Object = worksheet.Cells(row, 1).Value
                 Dim noiDungValue As Object = worksheet.Cells(row, 3).Value
                 Dim donViValue As Object = worksheet.Cells(row, 4).Value
                 Dim donGiaValue As Object = worksheet.Cells(row, 9).Value
-                DataTONG_HOP.Rows.Add(sttValue, noiDungValue, donViValue, donGiaValue)
+                DataTONG_HOP.Rows(DataTONG_HOP.Rows.Add(sttValue, noiDungValue, donViValue, donGiaValue)).Tag = row
             Next
-
-            workbook.Close()
-            excelApp.Quit()
         Catch ex As Exception
             MessageBox.Show("Không thể đọc dữ liệu " + ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
         Finally
+            If workbook IsNot Nothing Then workbook.Close()
+            If excelApp IsNot Nothing Then excelApp.Quit()
             If worksheet IsNot Nothing Then ReleaseObject(worksheet)
             If workbook IsNot Nothing Then ReleaseObject(workbook)
             If excelApp IsNot Nothing Then ReleaseObject(excelApp)
@@ -73,15 +72,16 @@ Public Class Import_Gia_Tong_Hop
             For row As Integer = 6 To 124
                 ' Only columns C (work item) and I (price) are written back; number and unit stay
                 ' as in the workbook.
-                worksheet.Cells(row, 3).Value = DataTONG_HOP.Rows(row - 6).Cells(1).Value
-                worksheet.Cells(row, 9).Value = DataTONG_HOP.Rows(row - 6).Cells(3).Value
+                Dim gridRow = DataTONG_HOP.Rows.Cast(Of DataGridViewRow).First(Function(r) r.Tag = row)
+                worksheet.Cells(row, 3).Value = gridRow.Cells(1).Value
+                worksheet.Cells(row, 9).Value = gridRow.Cells(3).Value
             Next
             workbook.Save()
         Catch ex As Exception
             MessageBox.Show("Không thể lưu File." + ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
         Finally
-            workbook.Close()
-            excelApp.Quit()
+            If workbook IsNot Nothing Then workbook.Close()
+            If excelApp IsNot Nothing Then excelApp.Quit()
             ReleaseObject(worksheet)
             ReleaseObject(workbook)
             ReleaseObject(excelApp)

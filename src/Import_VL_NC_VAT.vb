@@ -29,9 +29,10 @@ Public Class Import_VL_NC_VAT
             Save_text_ToExcel()
         Catch ex As Exception
             MessageBox.Show("Không thể lưu dữ liệu." & ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Return
         End Try
 
-        ' The form closes even after a failed save, and closing triggers the refresh in
+        ' The form closes only after a save that succeeded, and closing triggers the refresh in
         ' FormClosed.
         Me.Close()
     End Sub
@@ -76,12 +77,11 @@ Public Class Import_VL_NC_VAT
 
                 DataVL.Rows.Add(col1, col2, col3, col4)
             Next
-
-            workbook.Close()
-            excelApp.Quit()
         Catch ex As Exception
             MessageBox.Show("Không thể đọc dữ liệu " & ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
         Finally
+            If workbook IsNot Nothing Then workbook.Close()
+            If excelApp IsNot Nothing Then excelApp.Quit()
             ' Release COM objects
             ReleaseObject(worksheet)
             ReleaseObject(workbook)
@@ -210,12 +210,11 @@ Public Class Import_VL_NC_VAT
             ud_cp_dan_tiep.Text = worksheet.Cells(30, 5).Value * 100
             ud_loi_nhuan.Text = worksheet.Cells(31, 5).Value * 100
             ud_vat.Text = worksheet.Cells(32, 5).Value * 100
-
-            workbook.Close()
-            excelApp.Quit()
         Catch ex As Exception
             MessageBox.Show("Không thể đọc dữ liệu " & ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
         Finally
+            If workbook IsNot Nothing Then workbook.Close()
+            If excelApp IsNot Nothing Then excelApp.Quit()
             ' Release COM objects
             ReleaseObject(worksheet)
             ReleaseObject(workbook)
@@ -232,13 +231,13 @@ Public Class Import_VL_NC_VAT
             worksheet = workbook.Sheets(sheetName)
 
             row = 30
-            ' Val reads only the leading number, so "10.9" is saved as 0.109 and non-numeric text
-            ' is saved as 0.
-            worksheet.Range("E" & row).Value = Val(ud_cp_dan_tiep.Text) / 100
+            ' The text is read in the culture it was shown in, so "10.9" (or "10,9") is saved as
+            ' 0.109 and non-numeric text is saved as 0.
+            worksheet.Range("E" & row).Value = DuToan.TaiFileDinhMuc.CDouble(ud_cp_dan_tiep.Text) / 100
             row = 31
-            worksheet.Range("E" & row).Value = Val(ud_loi_nhuan.Text) / 100
+            worksheet.Range("E" & row).Value = DuToan.TaiFileDinhMuc.CDouble(ud_loi_nhuan.Text) / 100
             row = 32
-            worksheet.Range("E" & row).Value = Val(ud_vat.Text) / 100
+            worksheet.Range("E" & row).Value = DuToan.TaiFileDinhMuc.CDouble(ud_vat.Text) / 100
 
             ' Save the workbook
             workbook.Save()
@@ -246,6 +245,7 @@ Public Class Import_VL_NC_VAT
             Throw New Exception("Error opening or saving Excel file: " & ex.Message)
         Finally
             If workbook IsNot Nothing Then workbook.Close()
+            excelApp.Quit()
             ReleaseObject(worksheet)
             ReleaseObject(workbook)
             ReleaseObject(excelApp)

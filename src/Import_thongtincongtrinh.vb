@@ -47,7 +47,7 @@ Public Class Import_thongtincongtrinh
             Throw New Exception("Error opening or saving Excel file: " & ex.Message)
         Finally
             If workbook IsNot Nothing Then
-                workbook.Close()
+                workbook.Close(False)
             End If
             ' Quit runs even when Open or Save threw, after any opened workbook is closed.
             excelApp.Quit()
@@ -85,9 +85,6 @@ Public Class Import_thongtincongtrinh
             txt_ten_cdt.Text = XSheet.Cells(8, 3).Value
             txt_dia_diem_thi_cong.Text = XSheet.Cells(9, 3).Value
             txt_ngay_bg.Text = XSheet.Cells(10, 3).Value
-
-            xbook.Close()
-            excelApp.Quit()
 
         Catch ex As Exception
             MessageBox.Show("Không thể đọc dữ liệu " & ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)

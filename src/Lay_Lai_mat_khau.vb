@@ -38,7 +38,8 @@ Public Class Lay_Lai_mat_khau
                 If resultt Then
                     MessageBox.Show("Mật khẩu mới đã được gởi qua email của bạn.", "Thông báo", MessageBoxButtons.OK, MessageBoxIcon.Information)
                     Exit Sub
-
+                Else
+                    MessageBox.Show("Mật khẩu đã được đặt lại nhưng không gửi được email. Vui lòng khôi phục mật khẩu lại.", "Thông báo", MessageBoxButtons.OK, MessageBoxIcon.Error)
                 End If
 
             Else

@@ -166,8 +166,8 @@ Partial Public Module mdl_class_CauKien
             'Thép móng bằng
             Dim tl_cc_chinh_mb As Decimal
             ' Neck bars are counted once per neck, sl_mb*slcc_mb times. The length adds
-            ' 0.3*fiFA_cc_mb, which is 4.8 for a value of 16.
-            tl_cc_chinh_mb = TrongLuong_ThepChinh(sl_mb * slcc_mb, 0.3 + h1_mb + h2_mb + h3_mb + Hcm_mb + 0.3 * fiFA_cc_mb, slFA_cc_mb, fiFA_cc_mb)
+            ' 30*fiFA_cc_mb/1000, which is 0.48 for a value of 16.
+            tl_cc_chinh_mb = TrongLuong_ThepChinh(sl_mb * slcc_mb, 0.3 + h1_mb + h2_mb + h3_mb + Hcm_mb + (30 * fiFA_cc_mb / 1000), slFA_cc_mb, fiFA_cc_mb)
             Dim tl_cc_dai_mb As Decimal
             ' Neck stirrups here run only over Hcm_mb.
             tl_cc_dai_mb = TrongLuong_ThepDai(sl_mb * slcc_mb, Hcm_mb, Cx_mb, Cy_mb, fidai_cc_mb, adaiFA_cc_mb)
@@ -183,8 +183,8 @@ Partial Public Module mdl_class_CauKien
             thep_mb = tl_cc_chinh_mb + tl_cc_dai_mb + tl_de_dai_mb + tl_dam_chinh_mb + tl_dam_dai_mb
             thep_mbs = "Thép cổ cột và thép đế móng: " & tl_cc_chinh_mb & "+" & tl_cc_dai_mb & "+" & tl_de_dai_mb & "+" & tl_dam_chinh_mb & "+" & tl_dam_dai_mb
             'Bê tông móng bằng
-            BT_mb = sl_mb * L_mb * B1_mb * h1_mb + sl_mb * slcc_mb * Cx_mb * Cy_mb * Hcm_mb + (h2_mb / 6) * (L_mb * B1_mb + (L_mb + (Cx_mb + 0.1)) * (B1_mb + (Cy_mb + 0.1)) + (Cx_mb + 0.1) * (Cy_mb + 0.1))
-            BT_mbs = sl_mb & "*" & L_mb & "*" & B1_mb & "*" & h1_mb & "+" & sl_mb * slcc_mb & "*" & Cx_mb & "*" & Cy_mb & "*" & Hcm_mb & "+" & "((" & h2_mb & "/" & 6 & ")" & "*" & "(" & L_mb & "*" & B1_mb & "+" & "(" & L_mb & "+" & (Cx_mb + 0.1) & ")" & "*" & "(" & B1_mb & "+" & (Cy_mb + 0.1) & ")" & "+" & (Cx_mb + 0.1) & "*" & (Cy_mb + 0.1) & "))"
+            BT_mb = sl_mb * L_mb * B1_mb * h1_mb + sl_mb * slcc_mb * Cx_mb * Cy_mb * Hcm_mb + sl_mb * (h2_mb / 6) * (L_mb * B1_mb + (L_mb + (Cx_mb + 0.1)) * (B1_mb + (Cy_mb + 0.1)) + (Cx_mb + 0.1) * (Cy_mb + 0.1))
+            BT_mbs = sl_mb & "*" & L_mb & "*" & B1_mb & "*" & h1_mb & "+" & sl_mb * slcc_mb & "*" & Cx_mb & "*" & Cy_mb & "*" & Hcm_mb & "+" & sl_mb & "*" & "((" & h2_mb & "/" & 6 & ")" & "*" & "(" & L_mb & "*" & B1_mb & "+" & "(" & L_mb & "+" & (Cx_mb + 0.1) & ")" & "*" & "(" & B1_mb & "+" & (Cy_mb + 0.1) & ")" & "+" & (Cx_mb + 0.1) & "*" & (Cy_mb + 0.1) & "))"
 
         End Sub
 

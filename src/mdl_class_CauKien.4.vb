@@ -44,7 +44,7 @@ Partial Public Module mdl_class_CauKien
             VK_mbs = sl_mb * 2 & "*(" & L_mb & "+" & B1_mb & ")*" & h1_mb & "+" & slcc_mb * sl_mb & "*" & 2 & "*(" & Cx_mb & "+" & Cy_mb & ")*" & Hcm_mb
 
             'TÍNH THÉP
-            Dim thep_cc_chinh As Decimal = TrongLuong_ThepChinh(sl_mb * slcc_mb, 0.3 + h1_mb + h2_mb + h3_mb + Hcm_mb + 0.3 * fiFA_cc_mb, slFA_cc_mb, fiFA_cc_mb)
+            Dim thep_cc_chinh As Decimal = TrongLuong_ThepChinh(sl_mb * slcc_mb, 0.3 + h1_mb + h2_mb + h3_mb + Hcm_mb + (30 * fiFA_cc_mb / 1000), slFA_cc_mb, fiFA_cc_mb)
             ' Neck stirrups are counted for sl_mb*slcc_mb necks over the height Hcm_mb.
             Dim thep_cc_dai As Decimal = TrongLuong_ThepDai(sl_mb * slcc_mb, Hcm_mb, Cx_mb, Cy_mb, fidai_cc_mb, adaiFA_cc_mb)
             ' The bottom mesh uses one diameter and one spacing for both directions.
@@ -66,10 +66,10 @@ Partial Public Module mdl_class_CauKien
                 thep_mbs = "Thép cổ cột và thép đế móng: " & Ham_luong
             End If
 
-            ' The third term is a prismoid of height h2 that tapers from L x B1 to the neck
-            ' section plus 0.1 on each side.
-            BT_mb = sl_mb * L_mb * B1_mb * h1_mb + sl_mb * slcc_mb * Cx_mb * Cy_mb * Hcm_mb + (h2_mb / 6) * (L_mb * B1_mb + (L_mb + (Cx_mb + 0.1)) * (B1_mb + (Cy_mb + 0.1)) + (Cx_mb + 0.1) * (Cy_mb + 0.1))
-            BT_mbs = sl_mb & "*" & L_mb & "*" & B1_mb & "*" & h1_mb & "+" & sl_mb * slcc_mb & "*" & Cx_mb & "*" & Cy_mb & "*" & Hcm_mb & "+((" & h2_mb & "/" & 6 & ")*(" & L_mb & "*" & B1_mb & "+(" & L_mb & "+" & Cx_mb + 0.1 & ")*(" & B1_mb & "+" & Cy_mb + 0.1 & ")+" & Cx_mb + 0.1 & "*" & Cy_mb + 0.1 & "))"
+            ' The third term is a prismoid of height h2, one per footing, that tapers from L x B1
+            ' to the neck section plus 0.1 on each side.
+            BT_mb = sl_mb * L_mb * B1_mb * h1_mb + sl_mb * slcc_mb * Cx_mb * Cy_mb * Hcm_mb + sl_mb * (h2_mb / 6) * (L_mb * B1_mb + (L_mb + (Cx_mb + 0.1)) * (B1_mb + (Cy_mb + 0.1)) + (Cx_mb + 0.1) * (Cy_mb + 0.1))
+            BT_mbs = sl_mb & "*" & L_mb & "*" & B1_mb & "*" & h1_mb & "+" & sl_mb * slcc_mb & "*" & Cx_mb & "*" & Cy_mb & "*" & Hcm_mb & "+" & sl_mb & "*((" & h2_mb & "/" & 6 & ")*(" & L_mb & "*" & B1_mb & "+(" & L_mb & "+" & Cx_mb + 0.1 & ")*(" & B1_mb & "+" & Cy_mb + 0.1 & ")+" & Cx_mb + 0.1 & "*" & Cy_mb + 0.1 & "))"
         End Function
     End Class
 

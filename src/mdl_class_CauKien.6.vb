@@ -29,7 +29,7 @@ Partial Public Module mdl_class_CauKien
             bt_day_h = sl_h * L_h * B_h * H_btb
             xay_h = sl_h * 3 * (L_h + B_h) * H_h * 0.22
             trat_h = sl_h * 3 * (L_h + B_h) * H_h * 2
-            tam_dan_h = L_h * B_h * H_btd
+            tam_dan_h = sl_h * L_h * B_h * H_btd
 
             ' The three locals are read right after the call, so Tinh_VK_THEP_BT_Ham must fill
             ' them. A Decimal local starts at 0.
@@ -66,7 +66,7 @@ Partial Public Module mdl_class_CauKien
             bt_day_hs = sl_h & "*" & L_h & "*" & B_h & "*" & H_btb
             xay_hs = sl_h & "*" & 3 & "*(" & L_h & "+" & B_h & ")*" & H_h & "*" & 0.22
             trat_hs = sl_h & "*" & 3 & "*(" & L_h & "+" & B_h & ")*" & H_h & "*" & 2
-            tam_dan_hs = L_h & "*" & B_h & "*" & H_btd
+            tam_dan_hs = sl_h & "*" & L_h & "*" & B_h & "*" & H_btd
 
             ' These strings hold only the resulting numbers, with no formula.
             vk_hams = vk
@@ -111,14 +111,14 @@ Partial Public Module mdl_class_CauKien
         Public Sub KL_COT()
             Dim TLT_Cot As Decimal = TrongLuong_ThepChinh(Soluong_cot, H_cot, SL_Fa_cot, Phi_Fa_cot)
             Dim TLD_Cot As Decimal = TrongLuong_ThepDai(Soluong_cot, H_cot, X_cot, Y_cot, phi_Fa_cot1, a_Fa_cot1)
-            ' The formwork strip of Soluong_san slabs of height H_san is subtracted. Example:
-            ' Soluong_cot=2, H_cot=3, X_cot=0.3, Y_cot=0.4, Soluong_san=1, H_san=0.1 gives
-            ' 8.4-0.14 = 8.26.
-            VK_Cot = Soluong_cot * H_cot * 2 * (X_cot + Y_cot) - Soluong_san * H_san * 2 * (X_cot + Y_cot)
+            ' The formwork strip of Soluong_san slabs of height H_san is subtracted for each column.
+            ' Example: Soluong_cot=2, H_cot=3, X_cot=0.3, Y_cot=0.4, Soluong_san=1, H_san=0.1 gives
+            ' 8.4-0.28 = 8.12.
+            VK_Cot = Soluong_cot * H_cot * 2 * (X_cot + Y_cot) - Soluong_cot * Soluong_san * H_san * 2 * (X_cot + Y_cot)
             THEP_Cot = TLT_Cot + TLD_Cot
             ' With the same numbers this is 2*(0.36-0.012) = 0.696.
             BT_Cot = Soluong_cot * (H_cot * X_cot * Y_cot - Soluong_san * H_san * X_cot * Y_cot)
-            VK_Cots = Soluong_cot & "*" & H_cot & "*" & 2 & "*(" & X_cot & "+" & Y_cot & ")" & "-" & Soluong_san & "*" & H_san & "*" & 2 & "*(" & X_cot & "+" & Y_cot & ")"
+            VK_Cots = Soluong_cot & "*" & H_cot & "*" & 2 & "*(" & X_cot & "+" & Y_cot & ")" & "-" & Soluong_cot & "*" & Soluong_san & "*" & H_san & "*" & 2 & "*(" & X_cot & "+" & Y_cot & ")"
             THEP_Cots = "Thép chính, thép đai: " & Draws.ToStr(TLT_Cot, 2) & "+" & Draws.ToStr(TLD_Cot, 2)
             BT_Cots = Soluong_cot & "*(" & H_cot & "*" & X_cot & "*" & Y_cot & "-" & Soluong_san & "*" & H_san & "*" & X_cot & "*" & Y_cot & ")"
         End Sub
@@ -130,9 +130,9 @@ Partial Public Module mdl_class_CauKien
         Public Function KL_COT(ByVal LuaChon As Integer, ByVal Trong_luong As Decimal, ByVal Ham_luong As Decimal)
             Dim TLT_Cot As Decimal = TrongLuong_ThepChinh(Soluong_cot, H_cot, SL_Fa_cot, Phi_Fa_cot)
             Dim TLD_Cot As Decimal = TrongLuong_ThepDai(Soluong_cot, H_cot, X_cot, Y_cot, phi_Fa_cot1, a_Fa_cot1)
-            VK_Cot = Soluong_cot * H_cot * 2 * (X_cot + Y_cot) - Soluong_san * H_san * 2 * (X_cot + Y_cot)
+            VK_Cot = Soluong_cot * H_cot * 2 * (X_cot + Y_cot) - Soluong_cot * Soluong_san * H_san * 2 * (X_cot + Y_cot)
             BT_Cot = Soluong_cot * (H_cot * X_cot * Y_cot - Soluong_san * H_san * X_cot * Y_cot)
-            VK_Cots = Soluong_cot & "*" & H_cot & "*" & 2 & "*(" & X_cot & "+" & Y_cot & ")" & "-" & Soluong_san & "*" & H_san & "*" & 2 & "*(" & X_cot & "+" & Y_cot & ")"
+            VK_Cots = Soluong_cot & "*" & H_cot & "*" & 2 & "*(" & X_cot & "+" & Y_cot & ")" & "-" & Soluong_cot & "*" & Soluong_san & "*" & H_san & "*" & 2 & "*(" & X_cot & "+" & Y_cot & ")"
             BT_Cots = Soluong_cot & "*(" & H_cot & "*" & X_cot & "*" & Y_cot & "-" & Soluong_san & "*" & H_san & "*" & X_cot & "*" & Y_cot & ")"
             If LuaChon = 1 Then
                 THEP_Cot = TLT_Cot + TLD_Cot

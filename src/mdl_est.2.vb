@@ -111,9 +111,8 @@ Module mdl_est
     Private Sub SaveData123ToFile(filePath As String, formInstance As Form)
         Try
             Dim dgv = DirectCast(formInstance.Controls.Find("Data123", True).FirstOrDefault(), DataGridView)
-            ' A count of 1 or less means only the new-row placeholder, and nothing is written. A
-            ' .dgv already at this path is then left as it was, and Open will load it.
-            If dgv Is Nothing OrElse dgv.Rows.Count <= 1 Then Return ' Nếu không có dữ liệu, bỏ qua
+            ' An empty table writes an empty file, so Open empties the table too.
+            If dgv Is Nothing Then Return ' Nếu không có dữ liệu, bỏ qua
 
             Using writer As New StreamWriter(filePath, False, Text.Encoding.UTF8)
                 For Each row As DataGridViewRow In dgv.Rows
@@ -127,6 +126,7 @@ Module mdl_est
             End Using
         Catch ex As Exception
             Debug.WriteLine("Lỗi lưu Data123: " & ex.Message)
+            Throw
         End Try
     End Sub
 
@@ -140,15 +140,14 @@ Module mdl_est
             If dgv Is Nothing Then Return ' Nếu không tìm thấy DataGridView, bỏ qua
 
             Dim lines = File.ReadAllLines(filePath, Text.Encoding.UTF8)
-            If lines.Length = 0 Then Return ' Nếu file rỗng, bỏ qua
 
             ' Xóa dữ liệu cũ trước khi nhập file mới
             While dgv.Rows.Count > 1
-                dgv.Rows.RemoveAt(dgv.Rows.Count - 1)
+                dgv.Rows.RemoveAt(0)
             End While
 
-            ' 🔹 Xóa dòng cuối cùng (nếu còn sót)
-            If dgv.Rows.Count > 0 Then dgv.Rows.RemoveAt(0)
+            ' 🔹 Xóa dòng cuối cùng (nếu còn sót), but not the new-row placeholder
+            If dgv.Rows.Count > 0 AndAlso Not dgv.Rows(0).IsNewRow Then dgv.Rows.RemoveAt(0)
 
             ' Duyệt từng dòng trong file .dgv
             For Each line In lines
@@ -165,6 +164,7 @@ Module mdl_est
             Next
         Catch ex As Exception
             Debug.WriteLine("Lỗi đọc Data123: " & ex.Message)
+            Throw
         End Try
     End Sub
 
@@ -892,11 +892,10 @@ Module mdl_est
             Dim rowIndex As Integer = dong
             Dim last_Row As Integer = 200
 
-            ' Rows dong to 200 are blanked from column 1, not from cot, across as many columns as
-            ' the grid has.
+            ' Rows dong to 200 are blanked in the columns the grid is written to, from cot on.
             For i As Integer = rowIndex To last_Row
                 ' Xóa từng ô trong hàng
-                For j As Integer = 1 To Data123.Columns.Count
+                For j As Integer = cot To cot + Data123.Columns.Count - 1
                     xlSheet.Cells(i, j).Value = "" ' Xóa dữ liệu
                 Next j
             Next
@@ -1098,7 +1097,6 @@ Module mdl_est
             Next
 
             ' Lưu workbook ra file đã chọn
-            xlWorkbook.Save()
             xlWorkbook.SaveAs(oPathExcel)
 
         Catch ex As Exception
@@ -1287,24 +1285,29 @@ Module mdl_est
         ' Lấy Worksheet đầu tiên trong Workbook
         Dim xlWorksheet As Microsoft.Office.Interop.Excel.Worksheet = CType(xlWorkbook.Sheets(1), Microsoft.Office.Interop.Excel.Worksheet)
 
-        ' Đổ dữ liệu từ DataGridView sang Worksheet
-        For i As Integer = 0 To Data123.Rows.Count - 1
-            For j As Integer = 0 To Data123.Columns.Count - 1
-                ' The DataGridView indexer takes the column first, then the row.
-                xlWorksheet.Cells(i + 1, j + 1) = Data123(j, i).Value
+        Try
+            ' Đổ dữ liệu từ DataGridView sang Worksheet
+            For i As Integer = 0 To Data123.Rows.Count - 1
+                For j As Integer = 0 To Data123.Columns.Count - 1
+                    ' The DataGridView indexer takes the column first, then the row.
+                    xlWorksheet.Cells(i + 1, j + 1) = Data123(j, i).Value
+                Next
             Next
-        Next
 
-        ' Lưu Workbook vào file Excel
-        Dim saveFileDialog1 As New SaveFileDialog()
-        saveFileDialog1.Filter = "Excel Files|*.xlsx"
-        If saveFileDialog1.ShowDialog() = DialogResult.OK Then
-            xlWorkbook.SaveAs(saveFileDialog1.FileName)
-        End If
+            ' Lưu Workbook vào file Excel
+            Dim saveFileDialog1 As New SaveFileDialog()
+            saveFileDialog1.Filter = "Excel Files|*.xlsx"
+            If saveFileDialog1.ShowDialog() = DialogResult.OK Then
+                xlWorkbook.SaveAs(saveFileDialog1.FileName)
+            End If
 
-        ' Thoát ứng dụng Excel
-        xlApp.Quit()
-        ReleaseComObject(xlApp)
+        Finally
+            ' Thoát ứng dụng Excel
+            xlApp.Quit()
+            ReleaseComObject(xlWorksheet)
+            ReleaseComObject(xlWorkbook)
+            ReleaseComObject(xlApp)
+        End Try
 
     End Sub
 
@@ -1328,22 +1331,25 @@ Module mdl_est
             ' Lấy Worksheet đầu tiên trong Workbook
             Dim xlWorksheet As Microsoft.Office.Interop.Excel.Worksheet = CType(xlWorkbook.Sheets(1), Microsoft.Office.Interop.Excel.Worksheet)
 
-            ' Xóa dữ liệu cũ trong DataGridView
-            Data123.Rows.Clear()
+            Try
+                ' Xóa dữ liệu cũ trong DataGridView
+                Data123.Rows.Clear()
 
-            ' Đổ dữ liệu từ Excel sang DataGridView
-            For i As Integer = 1 To xlWorksheet.UsedRange.Rows.Count
-                Dim newRow As New DataGridViewRow()
-                Data123.Rows.Add(newRow)
-                For j As Integer = 1 To xlWorksheet.UsedRange.Columns.Count
-                    Data123(j - 1, i - 1).Value = xlWorksheet.Cells(i, j).Value
+                ' Đổ dữ liệu từ Excel sang DataGridView
+                For i As Integer = 1 To xlWorksheet.UsedRange.Rows.Count
+                    Dim newRow As New DataGridViewRow()
+                    Data123.Rows.Add(newRow)
+                    For j As Integer = 1 To xlWorksheet.UsedRange.Columns.Count
+                        Data123(j - 1, i - 1).Value = xlWorksheet.Cells(i, j).Value
+                    Next
                 Next
-            Next
 
-            ' Đóng Workbook và thoát ứng dụng Excel
-            xlWorkbook.Close(False)
-            xlApp.Quit()
-            ReleaseComObject(xlApp)
+            Finally
+                ' Đóng Workbook và thoát ứng dụng Excel
+                xlWorkbook.Close(False)
+                xlApp.Quit()
+                ReleaseComObject(xlApp)
+            End Try
 
         End If
     End Sub

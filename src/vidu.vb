@@ -14,9 +14,8 @@ Public Class vidu
 
     Private Sub btn_them_md_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btn_them_md.Click
         Dim Ten_md As String = txt_ten_md.Text
-        ' Direct String-to-Decimal conversion throws on empty or non-numeric text, unlike Val,
-        ' which returns 0.
-        Dim slmd As Decimal = txt_slmd.Text
+        ' Val reads empty or non-numeric text as 0, so a box left empty adds nothing.
+        Dim slmd As Decimal = Val(txt_slmd.Text)
         Dim fb As Decimal = 0.1D
         ' Val reads only the leading number; millimetres become metres, e.g. 1500 -> 1.5.
         Dim Lx_md As Decimal = Val(txt_Lx_md.Text) / 1000
@@ -26,11 +25,11 @@ Public Class vidu
         Dim H3_md As Decimal = Val(txt_H3_md.Text) / 1000
         Dim Cx_md As Decimal = Val(txt_Cx_md.Text) / 1000
         Dim Cy_md As Decimal = Val(txt_Cy_md.Text) / 1000
-        Dim fi_de_md As Decimal = txt_fi_de_md.Text
+        Dim fi_de_md As Decimal = Val(txt_fi_de_md.Text)
         Dim a_de_md As Decimal = Val(txt_a_de_md.Text) / 1000
-        Dim sl_cc_md As Decimal = txt_sl_cc_md.Text
-        Dim fi_cc_md As Decimal = txt_fi_cc_md.Text
-        Dim fi_dai_cc_md As Decimal = txt_fi_dai_cc_md.Text
+        Dim sl_cc_md As Decimal = Val(txt_sl_cc_md.Text)
+        Dim fi_cc_md As Decimal = Val(txt_fi_cc_md.Text)
+        Dim fi_dai_cc_md As Decimal = Val(txt_fi_dai_cc_md.Text)
         Dim a_dai_cc_md As Decimal = Val(txt_a_dai_cc_md.Text) / 1000
 
         Dim mdResult = New Mong_Don(Ten_md, slmd, fb, Lx_md, Ly_md, H1_md, H2_md, H3_md, Cx_md, Cy_md, fi_de_md, a_de_md, sl_cc_md, fi_cc_md, fi_dai_cc_md, a_dai_cc_md)
@@ -51,10 +50,11 @@ Public Class vidu
         HienThiDanhSach_MD()
         ' tự động cập nhật tên móng tiếp theo
         Dim i As Integer
-        ' Only the last character is incremented: "M1" -> "M2", "M9" -> "M10", but "M19" ->
-        ' "M110".
-        If Integer.TryParse(Ten_md.Substring(Ten_md.Length - 1), i) Then
-            Ten_md = Ten_md.Substring(0, Ten_md.Length - 1) & (i + 1).ToString()
+        ' The number the name ends in is incremented: "M1" -> "M2", "M9" -> "M10", "M19" -> "M20";
+        ' a name with none, or no name, gets a 1.
+        Dim so As String = Ten_md.Substring(Ten_md.TrimEnd("0123456789".ToCharArray()).Length)
+        If Integer.TryParse(so, i) Then
+            Ten_md = Ten_md.Substring(0, Ten_md.Length - so.Length) & (i + 1).ToString()
         Else
             Ten_md = Ten_md & "1"
         End If

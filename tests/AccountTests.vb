@@ -73,11 +73,23 @@ Public Class AccountTests
         Assert.False(File.Exists(Path_File_Store))
     End Sub
 
+    ''' <summary>Points the account or mail setting at a port of this machine where nothing listens.</summary>
+    Private Shared Sub Unreachable(setting As String)
+        Global.Estimate.My.MySettings.Default.Item(setting) = If(setting = "MailPort", CObj(1), "http://127.0.0.1:1/")
+    End Sub
+
     <Fact>
     Sub SignUpCreatesTheAccountKeepsItSignedInAndMailsIt()
+        ' A sign-up the server does not take keeps no sign-in and mails nothing.
+        Unreachable("AccountServer")
+        Assert.Contains("Đăng ký tài khoản thất bại.", SignUp(FilledSignUp(_email, "matkhau1", False), Reply(DialogResult.OK)).Single())
+        UseStandIns()
+        Assert.False(File.Exists(Path_File_Store))
+        Assert.Empty(MailTo(_email))
         Register()
         Assert.Equal(_email & "|" & md5("matkhau1"), File.ReadAllText(Path_File_Store))
-        Assert.Single(MailTo(_email))
+        ' The mail holds the account's details but not its password.
+        Assert.DoesNotContain("matkhau1", Assert.Single(MailTo(_email)))
         ' The address is now taken.
         Dim again As New Dang_ky_online
         again.Show()
@@ -124,6 +136,12 @@ Public Class AccountTests
         Drive(Sub() Press(f.btn_dang_nhap), Reply(DialogResult.OK))
         Dim signUp As New Dang_ky_online
         signUp.Show()
+        ' A server that does not answer leaves the sign-in as it was.
+        Unreachable("AccountServer")
+        Drive(Sub() Press(signUp.tsb_DangXuat), Reply(DialogResult.Yes), Reply(DialogResult.OK))
+        Assert.Contains("Đăng xuất không thành công.", Shown(1))
+        Assert.True(File.Exists(Path_File_Store))
+        UseStandIns()
         Drive(Sub() Press(signUp.tsb_DangXuat), Reply(DialogResult.Yes))
         Assert.False(File.Exists(Path_File_Store))
         Assert.Equal("404", APIHelper.SendPostRequest(Of ResponsedData)("/checkAccLoginCurrentPC", New With {.username = _email, .macaddress = AESHelper.GetAllMacAddresses()}).message)
@@ -153,6 +171,11 @@ Public Class AccountTests
         Dim f As New Lay_Lai_mat_khau
         f.Show()
         f.txtEmail.Text = _email
+        ' A new password that cannot be mailed is told of.
+        Unreachable("MailPort")
+        Drive(Sub() Press(f.btn_dang_nhap), Reply(DialogResult.Yes), Reply(DialogResult.OK))
+        Assert.Contains("không gửi được email", Shown(1))
+        UseStandIns()
         Drive(Sub() Press(f.btn_dang_nhap), Reply(DialogResult.Yes), Reply(DialogResult.OK))
         ' A second mail, after the sign-up's, carries the new password; the old one no longer signs in.
         Assert.Equal(2, MailTo(_email).Length)

@@ -85,6 +85,12 @@ Public Class EstimateWindowTests
         machines.CurrentCell = machines.Rows(0).Cells(0)
         Drive(Sub() Press(Member(Of Button)(frm, "bRemoveM")), Reply(DialogResult.No))
         Assert.Equal(count + 1, norm.VLNCM.Count)
+        ' With no norm chosen the buttons do nothing.
+        dgvDMS.CurrentCell = Nothing
+        For Each b In {"bAddVL", "bRemoveVL", "bAddM", "bRemoveM"}
+            Press(Member(Of Button)(frm, b))
+        Next
+        Assert.Equal(count + 1, norm.VLNCM.Count)
         frm.Close()
     End Sub
 

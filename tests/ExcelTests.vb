@@ -47,8 +47,11 @@ Public Class ExcelTests
         Dim frm As New DuToanFrm
         frm.Show()
         frm.txt_ten_cong_trinh.Text = "Nhà thử"
+        Dim progress As New List(Of Integer)
+        AddHandler frm.bgWorker.ProgressChanged, Sub(s, e) progress.Add(e.ProgressPercentage)
         Export(frm, LoaiFile.All)
         Assert.False(frm.Progress.Visible)
+        Assert.Equal(progress.OrderBy(Function(p) p), progress)
         Dim wb = Open(Path.Combine(_shown, "ESPro1.xlsx"))
         Dim dkl = Member(Of List(Of DinhMuc))(frm, "DKL")
         Dim detail As Excel.Worksheet = wb.Sheets("1.Đơn giá chi tiết")
@@ -97,18 +100,26 @@ Public Class ExcelTests
               Use(Of Import_VL_NC_VAT)(Sub(f)
                                           Assert.Equal("Xi măng PCB40", f.DataVL.Rows(1).Cells(1).Value)
                                           Assert.Equal("6.5", f.ud_cp_dan_tiep.Text)
-                                          f.DataVL.Rows(1).Cells(3).Value = 2000
-                                          f.ud_cp_dan_tiep.Text = "7"
+                                          ' A price that is no number is not saved, and the window stays.
+                                          f.DataVL.Rows(1).Cells(3).Value = "hai nghìn"
                                           Press(f.btnSave)
-                                      End Sub))
+                                          Assert.True(f.Visible)
+                                          f.DataVL.Rows(1).Cells(3).Value = 2000
+                                          ' A rate typed where a comma marks decimals.
+                                          Dim culture = Threading.Thread.CurrentThread.CurrentCulture
+                                          Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("vi-VN")
+                                          f.ud_cp_dan_tiep.Text = 7.5.ToString()
+                                          Press(f.btnSave)
+                                          Threading.Thread.CurrentThread.CurrentCulture = culture
+                                      End Sub), Reply(DialogResult.OK))
         Dim inputs As Excel.Worksheet = Open(excelFilePath).Sheets("In_VL_NC")
         Assert.Equal(2000.0, inputs.Cells(6, 5).Value)
-        Assert.Equal(0.07, CDbl(inputs.Cells(30, 5).Value), 6)
+        Assert.Equal(0.075, CDbl(inputs.Cells(30, 5).Value), 6)
         ' The column concrete's 425.4 kg of cement at 350 more a kg.
         Press(main.btn_tinh)
         Assert.Equal(before + 425.4 * 350, concrete())
         Drive(Sub() Global.Estimate.My.MyProject.Forms.Export_Khac.ShowDialog(),
-              Use(Of Export_Khac)(Sub(f) Assert.Equal(0.07, CDbl(Grid(f.EX_DataVL)(1)(3)), 6)))
+              Use(Of Export_Khac)(Sub(f) Assert.Equal(0.075, CDbl(Grid(f.EX_DataVL)(1)(3)), 6)))
         main.Close()
     End Sub
 
@@ -132,6 +143,7 @@ Public Class ExcelTests
     <Fact>
     Sub SummaryWindowCopiesAndExportsItsRowsIntoTheSampleWorkbook()
         Dim target = Path.Combine(_shown, "vat lieu.xlsx")
+        Dim template = File.ReadAllBytes(excelFilePath_Full)
         Drive(Sub() Global.Estimate.My.MyProject.Forms.Export_VL.ShowDialog(),
               Sub(f)
                   Press(Member(Of Button)(f, "btnCopy"))
@@ -144,6 +156,7 @@ Public Class ExcelTests
         ' The rows go into the sample workbook's third sheet from row 4, saved under the chosen name.
         Dim sheet As Excel.Worksheet = Open(target).Sheets(3)
         Assert.Equal("Xi măng PCB40", sheet.Cells(5, 2).Value)
+        Assert.Equal(template, File.ReadAllBytes(excelFilePath_Full))
     End Sub
 
     <Fact>
@@ -162,7 +175,10 @@ Public Class ExcelTests
         Drive(Sub() Global.Estimate.My.MyProject.Forms.Import_Gia_Tong_Hop.ShowDialog(),
               Use(Of Import_Gia_Tong_Hop)(Sub(f)
                                               Assert.Equal(119, f.DataTONG_HOP.Rows.Count)
-                                              f.DataTONG_HOP.Rows(0).Cells(3).Value = 12345
+                                              ' Sorted by work item, each row still goes back to its own sheet row.
+                                              Dim first = f.DataTONG_HOP.Rows(0)
+                                              f.DataTONG_HOP.Sort(f.DataTONG_HOP.Columns(1), ComponentModel.ListSortDirection.Descending)
+                                              first.Cells(3).Value = 12345
                                               Press(f.btnSave)
                                           End Sub))
         Dim main = MainWindowTests.TownHouseTakeOff()

@@ -64,8 +64,8 @@ Public Class MainWindowTests
         ' 12 × 1.75/6 × (1.5×1.6 + 4.2×4.4 + 2.7×2.8) by machine.
         Assert.Equal(79.632, main.DKL(0).KhoiLuong, 3)
         Assert.Equal("MÓNG ĐƠN", main.DKL(0).HangMuc)
-        ' 3 × 4 axes give 12 columns 0.22 × 0.3, 7.8 m less one 0.5 m beam high, through 2 slabs of 0.1 m.
-        Assert.Equal(12 * 7.3 * 2 * 0.52 - 2 * 0.1 * 2 * 0.52, main.DKL(56).KhoiLuong, 3)
+        ' 3 × 4 axes give 12 columns 0.22 × 0.3, 7.8 m less one 0.5 m beam high, each through 2 slabs of 0.1 m.
+        Assert.Equal(12 * 7.3 * 2 * 0.52 - 12 * 2 * 0.1 * 2 * 0.52, main.DKL(56).KhoiLuong, 3)
         Assert.Equal(12 * (7.3 * 0.22 * 0.3 - 2 * 0.1 * 0.22 * 0.3), main.DKL(58).KhoiLuong, 4)
         ' Nhà phố, 2 storeys: 3 bathrooms of 4.5 m² floor tiles.
         Assert.Equal(13.5, main.DKL(80).KhoiLuong, 3)
@@ -103,15 +103,35 @@ Public Class MainWindowTests
                   Dim v = DirectCast(f, vidu), closed = False
                   Press(v.btn_them_md)
                   Press(v.btn_them_md)
+                  ' With no name and no count, a footing of none is added, and the next name is 1.
+                  v.txt_ten_md.Text = ""
+                  v.txt_slmd.Text = ""
+                  Press(v.btn_them_md)
+                  Assert.Equal("1", v.txt_ten_md.Text)
+                  v.txt_slmd.Text = "12"
                   AddHandler v.FormClosing, Sub() closed = True
                   Press(v.btn_default)
                   Assert.True(closed)
               End Sub)
-        Drive(Sub() Press(main.mnuMongDon), Use(Of vidu)(Sub(v) Assert.Equal(2, v.lib_MD.Items.Count)))
+        Drive(Sub() Press(main.mnuMongDon), Use(Of vidu)(Sub(v) Assert.Equal(3, v.lib_MD.Items.Count)))
         Press(main.btn_tinh)
         ' Two footings M1 of the town house's take-off.
         Assert.Equal(2 * 79.632, main.DKL(0).KhoiLuong, 3)
         main.Close()
+    End Sub
+
+    <Fact>
+    Sub StripFootingsAndTanksCountEveryUnit()
+        ' Two strip footings 2 × 1 m, each with one neck whose four 16 mm bars are the only steel.
+        Dim strip As New Mong_Bang("MB1", 2, 1, 2, 1, 0.3, 0.3, 0.2, 0.4, 0.5, 0.22, 0.3, 4, 16, 6, 0, 12, 0, 0, 16, 6, 0)
+        strip.KL_MB(1, 0, 0)
+        ' A bar runs 0.3 m, the 1.4 m height and 30 diameters.
+        Assert.Equal(Math.Round(8 * (0.3 + 1.4 + 0.48) * 7850 / 1000000 * Math.PI / 4 * 16 ^ 2, 2), strip.thep_mb, 2)
+        Assert.Equal(2 * (2 * 1 * 0.3 + 0.22 * 0.3 * 0.5 + 0.2 / 6 * (2 * 1 + 2.32 * 1.4 + 0.32 * 0.4)), strip.BT_mb, 6)
+        ' Two septic tanks 2 × 1 m with a 0.05 m cover slab each.
+        Dim tanks As New Nuoc_Tuhoai_Ham(0, 0, 0, 0, 0, 0.05, 2, 2, 1, 1.5, 0, 0, 0, 0)
+        tanks.KL_NUOC_TUHOAI_HAM()
+        Assert.Equal(0.2, tanks.tam_dan_h, 6)
     End Sub
 
     <Fact>
@@ -156,8 +176,33 @@ Public Class MainWindowTests
         Assert.Equal(table, main.Data123.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells(1).Value)))
         Assert.Equal(total, main.lbl_tong_cong.Text)
         Assert.Equal(takeOff, main.DKL.Select(Function(x) x.KhoiLuong))
+        ' A component file that names another type is refused whole: no list changes and nothing is built.
+        Using fs As New FileStream(Path.ChangeExtension(file, ".dat"), FileMode.Create)
+            Dim formatter As New Runtime.Serialization.Formatters.Binary.BinaryFormatter()
+            formatter.Serialize(fs, New List(Of Mong_Don))
+            formatter.Serialize(fs, New Marker())
+        End Using
+        Drive(Sub() Press(main.mnuMo), ChooseFile(file), Reply(DialogResult.OK))
+        Assert.StartsWith("Lỗi: Lỗi mở file", Shown(1))
+        Assert.Equal(footing, SYS_LIST_MONG_DON.Single().Ten_md)
+        Assert.False(Marker.Built)
+        ' A save that cannot write the table says so.
+        Dim blocked = Path.Combine(Path.GetDirectoryName(file), "khong luu.est")
+        Directory.CreateDirectory(Path.ChangeExtension(blocked, ".dgv"))
+        Drive(Sub() Press(main.mnuLuu), ChooseFile(blocked), Reply(DialogResult.OK))
+        Assert.StartsWith("Lỗi: Lỗi lưu file", Shown(1))
         main.Close()
     End Sub
+
+    ''' <summary>A type of no component, which tells when a file has built it.</summary>
+    <Serializable>
+    Public Class Marker
+        Implements Runtime.Serialization.IDeserializationCallback
+        Public Shared Built As Boolean
+        Public Sub OnDeserialization(sender As Object) Implements Runtime.Serialization.IDeserializationCallback.OnDeserialization
+            Built = True
+        End Sub
+    End Class
 
     <Fact>
     Sub NewProjectLoadsTheSampleProject()

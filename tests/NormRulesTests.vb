@@ -35,7 +35,7 @@ Public Class NormRulesTests
             lines.Add(String.Join(vbTab, {i.ToString, "X." & i, "", "Việc " & i, "m3", ""}))
         Next
         lines.InsertRange(1, {String.Join(vbTab, {"", "", "NC", "Nhân công", "công", "2", "", "", ""}),
-                              String.Join(vbTab, {"", "", "TT01", "Vật tư", "kg", "3", "", "1,5", ""}),
+                              String.Join(vbTab, {"", "", "TT01", "Vật tư", "kg", "0,3", "", "1,5", ""}),
                               String.Join(vbTab, {"", "", "V001", "Xi măng", "kg", "4", ""}),
                               String.Join(vbTab, {"", "", "M003", "Máy trộn", "ca", "5", "", "", ""}),
                               String.Join(vbTab, {"", "", "GT", "Chi phí chung", "%", "6", "", "", ""})})
@@ -43,8 +43,9 @@ Public Class NormRulesTests
         Dim dms = TaiFileDinhMuc.TaiFile()
         Assert.Equal(97, dms.Count)
         Assert.Equal({LoaiDinhMuc.NC, LoaiDinhMuc.VL, LoaiDinhMuc.VL, LoaiDinhMuc.M}, dms(0).VLNCM.Select(Function(x) x.LoaiDinhMuc).ToArray())
-        ' A row of seven fields has no factor and takes 1; "1,5" reads as 1.5; the GT row is left out.
+        ' A row of seven fields has no factor and takes 1; "1,5" reads as 1.5 and "0,3" as 0.3; the GT row is left out.
         Assert.Equal({0.0, 1.5, 1.0, 0.0}, dms(0).VLNCM.Select(Function(x) x.HeSo).ToArray())
+        Assert.Equal({2.0, 0.3, 4.0, 5.0}, dms(0).VLNCM.Select(Function(x) x.DM).ToArray())
         Assert.Equal("MÓNG ĐƠN", dms(7).HangMuc)
         Assert.Equal("HOÀN THIỆN PHẦN TRẦN", dms(96).HangMuc)
     End Sub
@@ -54,7 +55,8 @@ Public Class NormRulesTests
         Dim norm As New DinhMuc With {.MaHieu = "A.1", .TenCongViec = "Việc", .VLNCM = New List(Of DinhMuc) From {
             New DinhMuc With {.MaHieu = "V001", .DM = 1, .HeSo = 1, .LoaiDinhMuc = LoaiDinhMuc.VL},
             New DinhMuc With {.MaHieu = "M099", .DM = 2, .HeSo = 1, .GiaThang = 7, .LoaiDinhMuc = LoaiDinhMuc.M}}}
-        Dim prices As New List(Of DinhMuc) From {New DinhMuc With {.MaHieu = "V001", .GiaThang = 100, .DonGia = 100}}
+        ' A code listed twice takes its first price.
+        Dim prices As New List(Of DinhMuc) From {New DinhMuc With {.MaHieu = "V001", .GiaThang = 100, .DonGia = 100}, New DinhMuc With {.MaHieu = "V001", .GiaThang = 300, .DonGia = 300}}
         Dim quantities As New List(Of DinhMuc) From {New DinhMuc With {.MaHieu = "A.1", .TenCongViec = "Việc", .KhoiLuong = 2}}
         TinhDonGia.Calculate(quantities, New List(Of DinhMuc) From {norm}, prices, 5, 6, 10)
         ' 100 + 2 × 7 of the machine that the prices lacked, then × 1.05 × 1.06 × 1.10.

@@ -113,6 +113,7 @@ Module ExportImportDMGT
         End If
 
         app.Calculation = Excel.XlCalculation.xlCalculationAutomatic
+        app.UseSystemSeparators = ns
         app.ScreenUpdating = True
         app.DisplayAlerts = True
         app.Visible = True
@@ -133,7 +134,7 @@ Module ExportImportDMGT
         Dim ns = app.UseSystemSeparators
 
         ' Excel ignores custom separators while UseSystemSeparators is True. The original settings
-        ' saved here are restored at the end of this method.
+        ' saved here are restored at the end of this method, and Excel is quit, even after a failure.
         app.UseSystemSeparators = False
         Dim deci = app.DecimalSeparator
         Dim theo = app.ThousandsSeparator
@@ -141,55 +142,58 @@ Module ExportImportDMGT
         app.DecimalSeparator = "."
         Debug.Print("Export: MoneyNumberFormat=" & MoneyNumberFormat)
 
-        If (wb Is Nothing) Then
-            wb = app.Workbooks.Open(file_path)
-        End If
-        If loai = LoaiFile.DinhMuc Then
-            Dim ws As Excel.Worksheet = GetWS(wb, LoaiFile.DinhMuc.ToString, Nothing)
-            If ws IsNot Nothing Then
-                ' The copy runs from A6 to the last used cell, which skips the header rows written
-                ' by the export.
-                Dim lastRow As Excel.Range = ws.Cells.SpecialCells(Excel.XlCellType.xlCellTypeLastCell, missing)
-                Dim startCell = ws.Range("A6")
-                Debug.Print(startCell.Row & " col=" & startCell.Column & " last: " & lastRow.Row & "/" & lastRow.Column)
-
-                Dim str1 As Excel.Range = ws.Range(startCell, lastRow)
-                ' The clipboard receives the cells' displayed text as tab-separated lines, the
-                ' format that the loaders split on vbTab. This replaces whatever the user had on
-                ' the clipboard.
-                str1.Copy()
-
-                Dim s = Clipboard.GetText()
-                ' The file name is the enum name, e.g. Data\DinhMuc.txt, and any existing file is
-                ' overwritten.
-                Dim file = IO.Path.Combine(Files.AssemblyDirectory, "Data", loai.ToString + ".txt")
-
-                System.IO.File.WriteAllText(file, s)
+        Try
+            If (wb Is Nothing) Then
+                wb = app.Workbooks.Open(file_path)
             End If
-        Else
-            Dim ws As Excel.Worksheet = GetWS(wb, "GiaThang", Nothing)
-            If ws IsNot Nothing Then
-                Dim lastRow As Excel.Range = ws.Cells.SpecialCells(Excel.XlCellType.xlCellTypeLastCell, missing)
-                Dim startCell = ws.Range("A6")
+            If loai = LoaiFile.DinhMuc Then
+                Dim ws As Excel.Worksheet = GetWS(wb, LoaiFile.DinhMuc.ToString, Nothing)
+                If ws IsNot Nothing Then
+                    ' The copy runs from A6 to the last used cell, which skips the header rows written
+                    ' by the export.
+                    Dim lastRow As Excel.Range = ws.Cells.SpecialCells(Excel.XlCellType.xlCellTypeLastCell, missing)
+                    Dim startCell = ws.Range("A6")
+                    Debug.Print(startCell.Row & " col=" & startCell.Column & " last: " & lastRow.Row & "/" & lastRow.Column)
 
-                Dim str1 As Excel.Range = ws.Range(startCell, lastRow)
-                str1.Copy()
+                    Dim str1 As Excel.Range = ws.Range(startCell, lastRow)
+                    ' The clipboard receives the cells' displayed text as tab-separated lines, the
+                    ' format that the loaders split on vbTab. This replaces whatever the user had on
+                    ' the clipboard.
+                    str1.Copy()
 
-                Dim s = Clipboard.GetText()
-                Dim file = IO.Path.Combine(Files.AssemblyDirectory, "Data", loai.ToString + ".txt")
+                    Dim s = Clipboard.GetText()
+                    ' The file name is the enum name, e.g. Data\DinhMuc.txt, and any existing file is
+                    ' overwritten.
+                    Dim file = IO.Path.Combine(Files.AssemblyDirectory, "Data", loai.ToString + ".txt")
 
-                System.IO.File.WriteAllText(file, s)
+                    System.IO.File.WriteAllText(file, s)
+                End If
+            Else
+                Dim ws As Excel.Worksheet = GetWS(wb, "GiaThang", Nothing)
+                If ws IsNot Nothing Then
+                    Dim lastRow As Excel.Range = ws.Cells.SpecialCells(Excel.XlCellType.xlCellTypeLastCell, missing)
+                    Dim startCell = ws.Range("A6")
+
+                    Dim str1 As Excel.Range = ws.Range(startCell, lastRow)
+                    str1.Copy()
+
+                    Dim s = Clipboard.GetText()
+                    Dim file = IO.Path.Combine(Files.AssemblyDirectory, "Data", loai.ToString + ".txt")
+
+                    System.IO.File.WriteAllText(file, s)
+                End If
             End If
-        End If
-        ' The workbook is closed without saving, so the source file is left unchanged.
-        wb.Close(False)
+            ' The workbook is closed without saving, so the source file is left unchanged.
+            wb.Close(False)
 
-
-        app.DecimalSeparator = deci
-        app.ThousandsSeparator = theo
-        app.UseSystemSeparators = ns
-        app.ScreenUpdating = True
-        app.DisplayAlerts = True
+        Finally
+            app.DecimalSeparator = deci
+            app.ThousandsSeparator = theo
+            app.UseSystemSeparators = ns
+            app.ScreenUpdating = True
+            app.DisplayAlerts = True
+            app.Quit()
+        End Try
     End Sub
 
 End Module

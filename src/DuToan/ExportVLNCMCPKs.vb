@@ -78,7 +78,7 @@ Module ExportVLNCMCPKs
         ws.Range(ws.Cells(6, 3), ws.Cells(CurrentRow, 3)).HorizontalAlignment = XlHAlign.xlHAlignLeft
         ws.Range(ws.Cells(6, 5), ws.Cells(CurrentRow, 7)).HorizontalAlignment = XlHAlign.xlHAlignRight
 
-        BorderAll(ws.Range(ws.Cells(5, 1), ws.Cells(CurrentRow, 6)))
+        BorderAll(ws.Range(ws.Cells(5, 1), ws.Cells(CurrentRow, 7)))
         Return ws
     End Function
 
@@ -197,7 +197,7 @@ Module ExportVLNCMCPKs
             ws.Cells(CurrentRow, 4).Value2 = d.DonVi
 
             ws.Cells(CurrentRow, 5).Value2 = "=" & d.DGVLAddress 'Vat lieu
-            ws.Cells(CurrentRow, 5).NumberFormat = KLNumberFormat
+            ws.Cells(CurrentRow, 5).NumberFormat = MoneyNumberFormat
 
             ws.Cells(CurrentRow, 6).Value2 = "=" & d.DGNCAddress 'Nhan cong
             ws.Cells(CurrentRow, 6).NumberFormat = MoneyNumberFormat
@@ -236,7 +236,7 @@ Module ExportVLNCMCPKs
 
         ws.Range(ws.Cells(CurrentRow, 5), ws.Cells(CurrentRow, 9)).NumberFormat = MoneyNumberFormat
         ws.Range(ws.Cells(CurrentRow, 5), ws.Cells(CurrentRow, 9)).Font.Bold = True
-        BorderAll(ws.Range(ws.Cells(5, 1), ws.Cells(CurrentRow, 7)))
+        BorderAll(ws.Range(ws.Cells(5, 1), ws.Cells(CurrentRow, 9)))
 
         Return ws
     End Function

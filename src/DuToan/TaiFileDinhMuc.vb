@@ -33,7 +33,7 @@ Module TaiFileDinhMuc
                             dmd.MaHieu = l1(2)
                             dmd.TenCongViec = l1(3)
                             dmd.DonVi = l1(4)
-                            dmd.DM = CDouble(l1(5))
+                            dmd.DM = CDouble(l1(5).Replace(",", "."))
                             dmd.HeSo = 1
 
                             Dim ddm As DinhMuc = dmd

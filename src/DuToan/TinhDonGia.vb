@@ -20,7 +20,7 @@ Module TinhDonGia
                 Dim x As DinhMuc = Nothing
                 Dim l = _DGT.Where(Function(u) Strs.Eq(u.MaHieu, vlncm.MaHieu)).ToList
                 If l.Count > 1 Then
-
+                    x = l(0)
                 ElseIf l.Count = 1 Then
                     x = l(0)
                 End If

@@ -195,9 +195,9 @@ Module XuatSheetDongiaChitiet
         Dim searchOK As Boolean = False
         Dim DKL1 = DKL.Where(Function(x) x.KhoiLuong > 0.00001).ToList
         For Each dm As DinhMuc In DKL1
-            ' Spreads progress over 40 to 80 and caps it at 80. With 100 items, item index 56
+            ' Spreads progress over 40 to 80 and caps it at 80. With 100 items, item index 50
             ' reports 40 + 40 × 50 / 100 = 60.
-            fm.bgWorker.ReportProgress(Math.Min(40 + 40 * (DKL1.IndexOf(dm) - 6) / DKL1.Count, 80))
+            fm.bgWorker.ReportProgress(Math.Min(40 + 40 * DKL1.IndexOf(dm) / DKL1.Count, 80))
 
             ws.Rows(startRow).VerticalAlignment = XlVAlign.xlVAlignTop
             ws.Cells(startRow, 1).Value2 = STT

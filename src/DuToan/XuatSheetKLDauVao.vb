@@ -52,6 +52,7 @@ Module XuatSheetKLDauVao
                 For Each dm In DGT.Where(Function(x) x.LoaiDinhMuc = ex.Key)
                     ws.Rows(r).Insert()
                     ws.Rows(r).VerticalAlignment = XlVAlign.xlVAlignTop
+                    ws.Rows(r).Font.Bold = False
 
                     ws.Cells(r, 1).Value2 = stt
                     ws.Cells(r, 2).Value2 = dm.MaHieu
@@ -68,7 +69,8 @@ Module XuatSheetKLDauVao
             Next
         End If
 
-        ws.Range(ws.Cells(6, 1), ws.Cells(r - 1, 5)).Font.Bold = False
+        ' A price sheet's group headers stay bold; its items were set plain above.
+        If sheetname.Contains("KL") Then ws.Range(ws.Cells(6, 1), ws.Cells(r - 1, 5)).Font.Bold = False
         ws.Range(ws.Cells(6, 1), ws.Cells(r, 5)).VerticalAlignment = XlVAlign.xlVAlignTop
         ws.Range(ws.Cells(6, 1), ws.Cells(r, 5)).VerticalAlignment = XlVAlign.xlVAlignTop
         ws.Range(ws.Cells(6, 3), ws.Cells(r, 3)).HorizontalAlignment = XlHAlign.xlHAlignLeft
