@@ -80,7 +80,7 @@ Public Class Import_Gia_Tong_Hop
         Catch ex As Exception
             MessageBox.Show("Không thể lưu File." + ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
         Finally
-            If workbook IsNot Nothing Then workbook.Close()
+            If workbook IsNot Nothing Then workbook.Close(False)
             If excelApp IsNot Nothing Then excelApp.Quit()
             ReleaseObject(worksheet)
             ReleaseObject(workbook)

@@ -244,7 +244,7 @@ Public Class Import_VL_NC_VAT
         Catch ex As Exception
             Throw New Exception("Error opening or saving Excel file: " & ex.Message)
         Finally
-            If workbook IsNot Nothing Then workbook.Close()
+            If workbook IsNot Nothing Then workbook.Close(False)
             excelApp.Quit()
             ReleaseObject(worksheet)
             ReleaseObject(workbook)
