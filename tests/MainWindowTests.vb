@@ -186,11 +186,13 @@ Public Class MainWindowTests
         Assert.StartsWith("Lỗi: Lỗi mở file", Shown(1))
         Assert.Equal(footing, SYS_LIST_MONG_DON.Single().Ten_md)
         Assert.False(Marker.Built)
-        ' A save that cannot write the table says so.
-        Dim blocked = Path.Combine(Path.GetDirectoryName(file), "khong luu.est")
-        Directory.CreateDirectory(Path.ChangeExtension(blocked, ".dgv"))
-        Drive(Sub() Press(main.mnuLuu), ChooseFile(blocked), Reply(DialogResult.OK))
-        Assert.StartsWith("Lỗi: Lỗi lưu file", Shown(1))
+        ' A save that cannot write the components or the table says so.
+        For Each part In {".dat", ".dgv"}
+            Dim blocked = Path.Combine(Path.GetDirectoryName(file), "khong luu" & part & ".est")
+            Directory.CreateDirectory(Path.ChangeExtension(blocked, part))
+            Drive(Sub() Press(main.mnuLuu), ChooseFile(blocked), Reply(DialogResult.OK))
+            Assert.StartsWith("Lỗi: Lỗi lưu file", Shown(1))
+        Next
         main.Close()
     End Sub
 
