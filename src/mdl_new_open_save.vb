@@ -287,13 +287,13 @@ Module mdl_new_open_save
 
                      Dim data_listview As String() = item.Data.Split({vbLf}, StringSplitOptions.RemoveEmptyEntries)
                      For Each line In data_listview
-                        Dim cells = line.Split(vbTab)
+                        Dim cells = line.TrimEnd(ChrW(13)).Split(vbTab)
 
                         ' The first cell becomes the item text and the rest become subitems,
-                        ' matching the saved layout.
+                        ' matching the saved layout; the last, after the closing tab, is empty.
                         Dim lvItem As New ListViewItem(cells(0))
 
-                        For i = 1 To cells.Length - 1
+                        For i = 1 To cells.Length - 2
                            lvItem.SubItems.Add(cells(i))
                         Next
 

@@ -163,6 +163,7 @@ Public Class MainWindowTests
         Dim total = main.lbl_tong_cong.Text
         Dim takeOff = main.DKL.Select(Function(x) x.KhoiLuong).ToList
         Dim footing = SYS_LIST_MONG_DON.Single().Ten_md
+        Dim axis = main.Liv_X.Items(1).SubItems.Cast(Of ListViewItem.ListViewSubItem).Select(Function(c) c.Text).ToList
         Drive(Sub() Press(main.mnuLuu), ChooseFile(file), Reply(DialogResult.OK))
         ' Another building, worked out.
         main.txt_dai_X.Text = "20000"
@@ -172,6 +173,7 @@ Public Class MainWindowTests
         Drive(Sub() Press(main.mnuMo), ChooseFile(file))
         Assert.Equal("10000", main.txt_dai_X.Text)
         Assert.Equal(3, main.Liv_X.Items.Count)
+        Assert.Equal(axis, main.Liv_X.Items(1).SubItems.Cast(Of ListViewItem.ListViewSubItem).Select(Function(c) c.Text))
         Assert.Equal(footing, SYS_LIST_MONG_DON.Single().Ten_md)
         Assert.Equal(table, main.Data123.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells(1).Value)))
         Assert.Equal(total, main.lbl_tong_cong.Text)
