@@ -5,17 +5,7 @@ Public Class Draws1
     ''' Rounds half to even, so ToStr(2.5, 0) gives "2". Math.Round throws if i is outside 0–15, and
     ''' trailing zeros are dropped.
     ''' </summary>
-    Public Shared Function ToStr(d As [Double], Optional i As Integer = 2) As [String]
-        Dim f As [String] = "0"
-
-        If i > 0 Then
-            f = "0."
-
-            For ii As Integer = 0 To i - 1
-                f += "0"
-            Next
-        End If
-
+    Public Shared Function ToStr(d As Double, Optional i As Integer = 2) As String
         Return Math.Round(d, i).ToString()
     End Function
 
