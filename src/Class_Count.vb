@@ -20,10 +20,10 @@ Public Enum ControlType
 End Enum
 
 <Serializable>
-Public Class VerisonState
+Public Class VersionState
    Public Property Name As String
    Public Property KyHieu As String
    Public Property FormName As String
    Public Property ID As Integer
-   Public Property ListVerison As List(Of StateControl)
+   Public Property ListVersion As List(Of StateControl)
 End Class

@@ -1,7 +1,7 @@
 Public Class Dang_ky_online
     Public Property isRegisterSuccessed As Boolean = False
     Dim macaddress As String
-    Private Sub Form1_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub Dang_ky_online_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         macaddress = AESHelper.GetAllMacAddresses()
     End Sub
     Protected Overrides Sub OnShown(e As EventArgs)

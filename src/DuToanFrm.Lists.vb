@@ -3,7 +3,6 @@ Imports System.Management
 Imports System.Web.Script.Serialization
 Imports System.Windows.Forms.VisualStyles.VisualStyleElement
 Imports Newtonsoft.Json
-Imports StyleToolStrip
 
 Partial Public Class DuToanFrm
     Inherits System.Windows.Forms.Form

@@ -23,7 +23,7 @@ Partial Public Class DuToanFrm
             e.Handled = True
         End If
     End Sub
-    Private Sub Form1_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub DuToanFrm_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         dgvDonGia.SelectionMode = DataGridViewSelectionMode.FullRowSelect
         dgvDonGia.ReadOnly = True
         dgvDonGia.ClipboardCopyMode = DataGridViewClipboardCopyMode.Disable
@@ -76,7 +76,7 @@ Partial Public Class DuToanFrm
 
         ResetData()
     End Sub
-    Private Sub Form1_FormClosed(sender As Object, e As System.Windows.Forms.FormClosedEventArgs) Handles Me.Closed
+    Private Sub DuToanFrm_FormClosed(sender As Object, e As System.Windows.Forms.FormClosedEventArgs) Handles Me.Closed
         SaveSetting(GetType(DinhMuc).GetType().Namespace, "Setting", cpGT.Name, cpGT.Text)
         SaveSetting(GetType(DinhMuc).GetType().Namespace, "Setting", cpLN.Name, cpLN.Text)
         SaveSetting(GetType(DinhMuc).GetType().Namespace, "Setting", cpVAT.Name, cpVAT.Text)

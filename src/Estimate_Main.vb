@@ -26,7 +26,7 @@ Public Class Estimate_Main
     End Sub
 
     Private Sub Estimate_Main_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
-        SaveFormSertting(Me)
+        SaveFormSetting(Me)
     End Sub
 
     ''' <summary>Empty lists for every kind of component, so a new building starts with none.</summary>

@@ -15,7 +15,7 @@ Public Class Import_VL_NC_VAT
         ' twice on load.
         Try
             LoadDataFromExcel()
-            LoadDataFromExcel_to_texbox()
+            LoadDataFromExcel_to_textbox()
         Catch ex As Exception
             MessageBox.Show("Không thể đọc dữ liệu" & ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
@@ -24,7 +24,7 @@ Public Class Import_VL_NC_VAT
         Try
             ' Prices are written before the percentages. If a price fails to convert, the
             ' percentages are not saved either.
-            SaveDataToExcel1()
+            SavePricesToExcel()
 
             Save_text_ToExcel()
         Catch ex As Exception
@@ -88,7 +88,7 @@ Public Class Import_VL_NC_VAT
             ReleaseObject(excelApp)
         End Try
     End Sub
-    Private Sub SaveDataToExcel1()
+    Private Sub SavePricesToExcel()
         Dim dataList As New List(Of Decimal)
         ' Grid row 0 (sheet row 5) is never written back. Grid row 1 goes to E6, which keeps the i
         ' + 5 mapping, so 24 values fill E6 to E29.
@@ -139,7 +139,7 @@ Public Class Import_VL_NC_VAT
             End If
         End Try
     End Sub
-    Sub SaveListToExcelColumn1(data As Decimal, filePath As String, sheetName As String, startColumnLetter As String, startRow As Integer)
+    Sub SaveValueToExcelCell(data As Decimal, filePath As String, sheetName As String, startColumnLetter As String, startRow As Integer)
         Dim excelApp As New Excel.Application()
         Dim workbook As Excel.Workbook = Nothing
         Dim worksheet As Excel.Worksheet = Nothing
@@ -190,7 +190,7 @@ Public Class Import_VL_NC_VAT
         End Try
     End Sub
 
-    Private Sub LoadDataFromExcel_to_texbox()
+    Private Sub LoadDataFromExcel_to_textbox()
         If Not IO.File.Exists(excelFilePath) Then
             MessageBox.Show("Không thể đọc dữ liệu", "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Exit Sub

@@ -28,7 +28,7 @@ Public Class Import_thongtincongtrinh
             workbook = excelApp.Workbooks.Open(excelFilePath_Full)
             worksheet = workbook.Sheets(sheetName)
 
-            ' Rows 5 to 10 of column C form a fixed layout. LoadDataFromExcel_to_texbox reads the
+            ' Rows 5 to 10 of column C form a fixed layout. LoadDataFromExcel_to_textbox reads the
             ' same cells, so change both mappings together.
             worksheet.Range("C" & 5).Value = txt_ten_cong_trinh.Text
             worksheet.Range("C" & 6).Value = txt_ten_hang_muc.Text
@@ -63,7 +63,7 @@ Public Class Import_thongtincongtrinh
     ''' <summary>
     ''' Cells(row, 3) is column C, the same cells Save_text_ToExcel writes.
     ''' </summary>
-    Private Sub LoadDataFromExcel_to_texbox()
+    Private Sub LoadDataFromExcel_to_textbox()
         If Not System.IO.File.Exists(excelFilePath_Full) Then
             MessageBox.Show("Không thể đọc dữ liệu", "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return
@@ -107,7 +107,7 @@ Public Class Import_thongtincongtrinh
     Private Sub Import_thongtincongtrinh_Load(sender As Object, e As EventArgs) Handles MyBase.Load
 
         Try
-            LoadDataFromExcel_to_texbox()
+            LoadDataFromExcel_to_textbox()
         Catch ex As Exception
             MessageBox.Show("Không thể đọc dữ liệu" & ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try

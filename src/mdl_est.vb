@@ -42,7 +42,7 @@ Partial Module mdl_est
             Dim xml = File.ReadAllText(estPath)
             ' A parse failure here jumps to the catch below. No settings are applied and the .dat
             ' and .dgv files are not read.
-            Dim states As List(Of StateControl) = DeserializeXmlStringToObject1(Of List(Of StateControl))(xml)
+            Dim states As List(Of StateControl) = DeserializeXmlStringToObject(Of List(Of StateControl))(xml)
 
             ' Form settings are restored before the grid files are loaded.
             RestoreSettingsToForm(formInstance, states)

@@ -14,7 +14,7 @@ Module mdl_new_open_save
    ''' Writes the .est XML first, then the .dat beside it. If the .dat step throws, the new XML
    ''' stays on disk. Every error only goes to debug output.
    ''' </summary>
-   Public Sub SaveFormSertting(ByVal MyForm As Form)
+   Public Sub SaveFormSetting(ByVal MyForm As Form)
       Try
          Dim formName As String = MyForm.Name
 
@@ -57,7 +57,7 @@ Module mdl_new_open_save
          Dim xmlData As String = File.ReadAllText(xmlPath)
 
          ' 👉 Deserialize thành list
-         Dim listData As List(Of StateControl) = DeserializeXmlStringToObject1(Of List(Of StateControl))(xmlData)
+         Dim listData As List(Of StateControl) = DeserializeXmlStringToObject(Of List(Of StateControl))(xmlData)
 
          ' 👉 Restore
          RestoreSettingsToForm(MyForm, listData)
@@ -87,7 +87,7 @@ Module mdl_new_open_save
          Dim xmlData As String = File.ReadAllText(xmlPath)
 
          ' 👉 Deserialize thành list
-         Dim listData As List(Of StateControl) = DeserializeXmlStringToObject1(Of List(Of StateControl))(xmlData)
+         Dim listData As List(Of StateControl) = DeserializeXmlStringToObject(Of List(Of StateControl))(xmlData)
 
          ' 👉 Restore
          RestoreSettingsToForm(MyForm, listData)
@@ -111,7 +111,7 @@ Module mdl_new_open_save
       Return writer.ToString()
    End Function
 
-   Public Function DeserializeXmlStringToObject1(Of T As Class)(xmlString As String) As T
+   Public Function DeserializeXmlStringToObject(Of T As Class)(xmlString As String) As T
       Dim serializer As New XmlSerializer(GetType(T))
 
       Using reader As New StringReader(xmlString)

@@ -1,6 +1,5 @@
 Imports Excel = Microsoft.Office.Interop.Excel
 Imports Estimate.Files
-Imports Estimate.Cells
 
 Namespace DuToan
 Module ExportImportDMGT
