@@ -535,15 +535,15 @@ Public Class Estimate_Main
     End Sub
 
     Private Sub mnuXuatMau_Click(sender As Object, e As EventArgs) Handles mnuXuatMau.Click
-        xuat_excel_est0(Data123, 2, 1, 4)
+        xuat_excel_mau(Data123, 2, 1, 4)
     End Sub
 
     Private Sub mnuXuatMauChen_Click(sender As Object, e As EventArgs) Handles mnuXuatMauChen.Click
-        xuat_excel_est00(Data123, 2, 1, 4)
+        xuat_excel_mau_chen(Data123, 2, 1, 4)
     End Sub
 
     Private Sub mnuLuuVaoMau_Click(sender As Object, e As EventArgs) Handles mnuLuuVaoMau.Click
-        xuat_excel_est2(Data123, 2, 1, 4)
+        luu_vao_mau(Data123, 2, 1, 4)
     End Sub
 
     Private Sub mnuXuatExcel_Click(sender As Object, e As EventArgs) Handles mnuXuatExcel.Click
@@ -551,11 +551,11 @@ Public Class Estimate_Main
     End Sub
 
     Private Sub mnuXuatExcelFile_Click(sender As Object, e As EventArgs) Handles mnuXuatExcelFile.Click
-        xuat_excel_test(Data123)
+        xuat_excel_file(Data123)
     End Sub
 
     Private Sub mnuNhapExcel_Click(sender As Object, e As EventArgs) Handles mnuNhapExcel.Click
-        nhap_excel_test(Data123)
+        nhap_excel_file(Data123)
         HienThiTongCong()
     End Sub
 

@@ -88,7 +88,7 @@ Public Class Export_Khac
         Try
             ' If the first export throws for any reason, the plain export is tried before an error
             ' is shown.
-            xuat_excel_est1(EX_DataVL, 6, 1, 4)
+            xuat_excel_mau_ghi_de(EX_DataVL, 6, 1, 4)
         Catch ex As Exception
             Try
                 xuat_excel_est(EX_DataVL)

@@ -97,7 +97,7 @@ Public Class Export_M
     Private Sub Btn_Xuat_excel_Click(sender As Object, e As EventArgs) Handles Btn_Xuat_excel.Click
         Try
             ' Falls back to xuat_excel_est; the message appears only if both exports fail.
-            xuat_excel_est1(EX_DataVL, 5, 1, 4)
+            xuat_excel_mau_ghi_de(EX_DataVL, 5, 1, 4)
         Catch ex As Exception
 
             Try

@@ -102,7 +102,7 @@ Public Class Export_NC
         Try
             ' If the first export throws, the second is tried; only the second one's error is
             ' shown.
-            xuat_excel_est1(EX_DataVL, 4, 1, 4)
+            xuat_excel_mau_ghi_de(EX_DataVL, 4, 1, 4)
         Catch ex As Exception
             Try
                 xuat_excel_est(EX_DataVL)

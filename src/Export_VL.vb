@@ -85,7 +85,7 @@ Public Class Export_VL
     Private Sub Btn_Xuat_excel_Click(sender As Object, e As EventArgs) Handles Btn_Xuat_excel.Click
         Try
             ' Any failure falls back to xuat_excel_est; only the fallback's error is shown.
-            xuat_excel_est1(EX_DataVL, 3, 1, 4)
+            xuat_excel_mau_ghi_de(EX_DataVL, 3, 1, 4)
         Catch ex As Exception
             Try
                 xuat_excel_est(EX_DataVL)

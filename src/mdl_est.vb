@@ -841,7 +841,7 @@ Partial Module mdl_est
     ''' The grid is written at column cot and row dong of sheet sheetID of SampleFile.xlsx, and a
     ''' copy is saved under a new name.
     ''' </summary>
-    Public Sub xuat_excel_est0(ByVal Data123 As DataGridView, ByVal sheetID As Integer, ByVal cot As Integer, ByVal dong As Integer)
+    Public Sub xuat_excel_mau(ByVal Data123 As DataGridView, ByVal sheetID As Integer, ByVal cot As Integer, ByVal dong As Integer)
 
         If Data123.Rows.Count = 0 Then
             ' Hiển thị thông báo xác nhận với [Yes] và [No]
@@ -940,7 +940,7 @@ Partial Module mdl_est
 
     End Sub
 
-    Public Sub xuat_excel_est00(ByVal Data123 As DataGridView, ByVal sheetID As Integer, ByVal cot As Integer, ByVal dong As Integer)
+    Public Sub xuat_excel_mau_chen(ByVal Data123 As DataGridView, ByVal sheetID As Integer, ByVal cot As Integer, ByVal dong As Integer)
 
         If Data123.Rows.Count = 0 Then
             ' Hiển thị thông báo xác nhận với [Yes] và [No]
@@ -1035,10 +1035,10 @@ Partial Module mdl_est
     End Sub
 
     ''' <summary>
-    ''' Unlike xuat_excel_est0, no template rows are cleared first, so template rows past the
+    ''' Unlike xuat_excel_mau, no template rows are cleared first, so template rows past the
     ''' written data keep their old content.
     ''' </summary>
-    Public Sub xuat_excel_est1(ByVal Data123 As DataGridView, ByVal sheetID As Integer, ByVal cot As Integer, ByVal dong As Integer)
+    Public Sub xuat_excel_mau_ghi_de(ByVal Data123 As DataGridView, ByVal sheetID As Integer, ByVal cot As Integer, ByVal dong As Integer)
 
         If Data123.Rows.Count = 0 Then
             ' Hiển thị thông báo xác nhận với [Yes] và [No]
@@ -1127,7 +1127,7 @@ Partial Module mdl_est
     ''' There is no save dialog. The data is saved into SampleFile.xlsx itself, Excel is quit, and
     ''' the template is then opened.
     ''' </summary>
-    Public Sub xuat_excel_est2(ByVal Data123 As DataGridView, ByVal sheetID As Integer, ByVal cot As Integer, ByVal dong As Integer)
+    Public Sub luu_vao_mau(ByVal Data123 As DataGridView, ByVal sheetID As Integer, ByVal cot As Integer, ByVal dong As Integer)
 
         If Data123.Rows.Count = 0 Then
             ' Hiển thị thông báo xác nhận với [Yes] và [No]
@@ -1274,7 +1274,7 @@ Partial Module mdl_est
         MessageBox.Show("Bảng tiên lượng đã được Copy vào Clipboard. Mở Excel dùng Ctrl+V để Paste dữ liệu!", "Thông báo!")
     End Sub
 
-    Public Sub xuat_excel_test(ByVal Data123 As DataGridView)
+    Public Sub xuat_excel_file(ByVal Data123 As DataGridView)
 
         ' Tạo một Application Excel
         Dim xlApp As Microsoft.Office.Interop.Excel.Application = New Microsoft.Office.Interop.Excel.Application()
@@ -1315,7 +1315,7 @@ Partial Module mdl_est
     ''' The sheet's data is assumed to start at A1. The used range must not have more columns than
     ''' the grid, or indexing the grid throws.
     ''' </summary>
-    Public Sub nhap_excel_test(ByVal Data123 As DataGridView)
+    Public Sub nhap_excel_file(ByVal Data123 As DataGridView)
 
         ' Hiển thị hộp thoại chọn file Excel
         Dim openFileDialog1 As New OpenFileDialog()
