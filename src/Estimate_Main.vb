@@ -456,7 +456,7 @@ Public Class Estimate_Main
     End Sub
 
     Private Sub mnuMongDon_Click(sender As Object, e As EventArgs) Handles mnuMongDon.Click
-        vidu.ShowDialog(Me)
+        frm_Mong_Don.ShowDialog(Me)
     End Sub
 
     Private Sub mnuThongTinCongTrinh_Click(sender As Object, e As EventArgs) Handles mnuThongTinCongTrinh.Click

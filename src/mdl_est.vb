@@ -1693,7 +1693,7 @@ Partial Module mdl_est
     End Sub
 
     ''' <summary>
-    ''' In the shown code, the methods that start Excel use locals named excelApp that shadow this
+    ''' The methods that start Excel use locals named excelApp that shadow this
     ''' field, so they never set it.
     ''' </summary>
     Public Sub CloseExcelApp()

@@ -20,7 +20,7 @@ Public Class MainWindowTests
         main.txt_dai_Y.Text = "15000"
         main.txt_so_tang.Text = "2"
         Press(main.btn_tao_truc)
-        Drive(Sub() Press(main.mnuMongDon), Use(Of vidu)(Sub(v) Press(v.btn_them_md)))
+        Drive(Sub() Press(main.mnuMongDon), Use(Of frm_Mong_Don)(Sub(v) Press(v.btn_them_md)))
         Press(main.btn_tinh)
         Return main
     End Function
@@ -100,7 +100,7 @@ Public Class MainWindowTests
         Press(main.btn_tao_truc)
         Drive(Sub() Press(main.mnuMongDon),
               Sub(f)
-                  Dim v = DirectCast(f, vidu), closed = False
+                  Dim v = DirectCast(f, frm_Mong_Don), closed = False
                   Press(v.btn_them_md)
                   Press(v.btn_them_md)
                   ' With no name and no count, a footing of none is added, and the next name is 1.
@@ -113,7 +113,7 @@ Public Class MainWindowTests
                   Press(v.btn_default)
                   Assert.True(closed)
               End Sub)
-        Drive(Sub() Press(main.mnuMongDon), Use(Of vidu)(Sub(v) Assert.Equal(3, v.lib_MD.Items.Count)))
+        Drive(Sub() Press(main.mnuMongDon), Use(Of frm_Mong_Don)(Sub(v) Assert.Equal(3, v.lib_MD.Items.Count)))
         Press(main.btn_tinh)
         ' Two footings M1 of the town house's take-off.
         Assert.Equal(2 * 79.632, main.DKL(0).KhoiLuong, 3)

@@ -1,5 +1,5 @@
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
-Partial Class vidu
+Partial Class frm_Mong_Don
     Inherits System.Windows.Forms.Form
 
     'Form overrides dispose to clean up the component list.
@@ -555,7 +555,7 @@ Partial Class vidu
         Me.TextBox1.TabIndex = 217
         Me.TextBox1.Text = "300"
         '
-        'vidu
+        'frm_Mong_Don
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
@@ -569,7 +569,7 @@ Partial Class vidu
         Me.Controls.Add(Me.txt_ten_md)
         Me.Controls.Add(Me.btn_default)
         Me.Controls.Add(Me.gr_mong_don)
-        Me.Name = "vidu"
+        Me.Name = "frm_Mong_Don"
         Me.Text = "vidu"
         Me.gr_mong_don.ResumeLayout(False)
         Me.gr_mong_don.PerformLayout()

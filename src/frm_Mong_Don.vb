@@ -1,7 +1,7 @@
 Imports System.Math
 
-Public Class vidu
-    Private Sub vidu_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+Public Class frm_Mong_Don
+    Private Sub frm_Mong_Don_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' The main window starts and renews the shared list (New, Open); each load shows the
         ' footings it holds.
         HienThiDanhSach_MD()
