@@ -141,10 +141,9 @@ Public Class Dang_ky_online
                                                                          .pcName = Constants.PCNAME,
                                                                          .macaddress = macaddress})
 
-        Dim sender_email As String = email
         Dim subject As String = "Phần mềm sxCAD gửi bạn thông tin tài khoản sử dụng Online"
         Dim content As String = "<p> <b><span style='color: red;'>Thông tin tài khoản của bạn:</span></b> </p><p>- Địa chỉ email: " & System.Net.WebUtility.HtmlEncode(email) & "</p><p>- Họ tên: " & System.Net.WebUtility.HtmlEncode(name) & "</p><p>- Điện thoại: " & System.Net.WebUtility.HtmlEncode(phone) & "</p><p>- Địa chỉ: " & System.Net.WebUtility.HtmlEncode(address)
-        Dim isSendSuccess As Boolean = emailapp.SendEmail(emailapp.SENDER_EMAIL, emailapp.SENDER_PASSWORD, sender_email, subject, content)
+        Dim isSendSuccess As Boolean = emailapp.SendEmail(emailapp.SENDER_EMAIL, emailapp.SENDER_PASSWORD, email, subject, content)
         If isSendSuccess Then
             MsgBox("Gửi thông tin tài khoản của bạn đến Email thành công.", vbInformation, "Thông báo!")
         End If

@@ -82,8 +82,6 @@ Partial Public Class DuToanFrm
 
     Private Sub BackgroundWorker_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs)
         If ExportType = LoaiFile.All Then
-            Dim CPK As Double = CDouble(cpGT.Text, 0)
-
             ' Descriptions are copied by index. DienGiai must not have more items than DKL, or the
             ' loop goes past the end of DKL.
             If Not DienGiai Is Nothing Then

@@ -706,10 +706,7 @@ Partial Module mdl_est
                                     Dim danxphaux As Decimal = Liv_X.Items(Lv_x + 1).SubItems(4).Text 'Khoảng cách đến Trục X trước
                                     Dim danxphaut As Decimal = Liv_X.Items(Lv_x + 1).SubItems(3).Text
 
-                                    Dim dtbx As String = (Max_XL - 0) * (Max_HL - 1)
-
                                     Dim danxsaut As Decimal = Liv_Y.Items(Lv_y + 1).SubItems(3).Text
-                                    Dim dtby As String = (Max_YL - 0) * (Max_HL - 1)
 
                                     ' Each LoaiBien code selects one quantity formula. Codes 5, 7,
                                     ' 8 and 9 divide by 1000, converting millimetre coordinates to

@@ -7,11 +7,7 @@ Module ExportImportDMGT
     Public DMNumberFormat As String = Defs.DMNumberFormat
     Public KLNumberFormat As String = Defs.KLNumberFormat
     Public Sub ExportDMGT(DKL As List(Of DinhMuc), DGT As List(Of DinhMuc), file As LoaiFile, fm As DuToanFrm)
-        Dim rowst% = 6
-        Dim sttdm% = 1
-        Dim cnt = rowst
         Dim wb As Excel.Workbook = Nothing
-        Dim beginrow = cnt
         Dim app = StartExcel(wb)
 
         ' Startup Excel
@@ -19,7 +15,6 @@ Module ExportImportDMGT
         If app Is Nothing Then
             Exit Sub
         End If
-        Dim missing = System.Reflection.Missing.Value
 
         app.ScreenUpdating = True
         app.DisplayAlerts = True
@@ -83,7 +78,6 @@ Module ExportImportDMGT
                 ws.Cells(row, 4).Font.Italic = True
                 ws.Cells(row, 5).Value2 = dm.DonVi
 
-                Dim startrow = row
                 row += 1
                 If dm.VLNCM IsNot Nothing Then
                     For Each d In dm.VLNCM

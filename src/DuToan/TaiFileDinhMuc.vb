@@ -36,21 +36,20 @@ Module TaiFileDinhMuc
                             dmd.DM = CDouble(l1(5).Replace(",", "."))
                             dmd.HeSo = 1
 
-                            Dim ddm As DinhMuc = dmd
                             ' The factor defaults to 1 when the row has no eighth field. A comma
                             ' becomes a dot, e.g. "1,5" becomes "1.5".
                             If l1.Count > 7 Then
-                                ddm.HeSo = CDouble(l1(7).Replace(",", ".").Trim)
+                                dmd.HeSo = CDouble(l1(7).Replace(",", ".").Trim)
                             End If
-                            d.VLNCM.Add(ddm)
+                            d.VLNCM.Add(dmd)
                             ' "NC" is matched exactly first. Otherwise a code containing V or TT
                             ' is VL, e.g. "TT01", and anything else is M.
                             If l1(2).ToUpper = "NC" Then
-                                ddm.LoaiDinhMuc = LoaiDinhMuc.NC
+                                dmd.LoaiDinhMuc = LoaiDinhMuc.NC
                             ElseIf l1(2).ToUpper.Contains("V") OrElse l1(2).ToUpper.Contains("TT") Then
-                                ddm.LoaiDinhMuc = LoaiDinhMuc.VL
+                                dmd.LoaiDinhMuc = LoaiDinhMuc.VL
                             Else
-                                ddm.LoaiDinhMuc = LoaiDinhMuc.M
+                                dmd.LoaiDinhMuc = LoaiDinhMuc.M
                             End If
                         End If
                     End If

@@ -43,8 +43,6 @@ Module XuatSheetDongiaChitiet
         DinhMuc.GTLNVAT.FirstOrDefault(Function(x) x.MaHieu.ToUpper.Contains("LN")).DM = LN
         DinhMuc.GTLNVAT.FirstOrDefault(Function(x) x.MaHieu.ToUpper.Contains("VAT")).DM = VAT
 
-        Dim missValue As Object = System.Reflection.Missing.Value
-
         xlApp.ScreenUpdating = True
         xlApp.DisplayAlerts = True
 
@@ -192,7 +190,6 @@ Module XuatSheetDongiaChitiet
         Dim STT As Integer = 1
 
         Dim shName As String = ws.Cells(startRow, 1).Address
-        Dim searchOK As Boolean = False
         Dim DKL1 = DKL.Where(Function(x) x.KhoiLuong > 0.00001).ToList
         For Each dm As DinhMuc In DKL1
             ' Spreads progress over 40 to 80 and caps it at 80. With 100 items, item index 50
